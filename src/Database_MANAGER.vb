@@ -165,7 +165,7 @@ Public Class Database_MANAGER : Implements IDisposable
         End If
 
         'Request Sign In
-        UserAccess(UserAccessTypes.RecordsView) = True
+        UserAccess(UserAccessTypes.VIEW_HOUSEHOLDS) = True
         Dim CorrectPassword As Boolean = False
         Dim SIForm As FormSignIn
         Dim CurrentUser As objDatabaseUser
@@ -180,7 +180,7 @@ Public Class Database_MANAGER : Implements IDisposable
                     SignedInUserPassword = .Password.Text
                 End With
             End Using
-            If Not UserAccess(UserAccessTypes.RootOverride) Then
+            If Not UserAccess(UserAccessTypes.UNUSED7) Then
                 CurrentUser = Settings.CurrentDatabaseUser
                 If CurrentUser IsNot Nothing Then
                     With CurrentUser
@@ -210,7 +210,7 @@ Public Class Database_MANAGER : Implements IDisposable
                             .Editor = "SignIn"
 
                             'Check Fiscal Year
-                            If .Access(UserAccessTypes.DBCreate) Then
+                            If .Access(UserAccessTypes.ADMIN) Then
                                 ' This compares today with day 1 of FirstMonthOfFiscalYear in the
                                 ' current calendar year. A difference under 5 days gives a
                                 ' nine-day window; with month 7 it runs from 27 June to 5 July.
@@ -222,7 +222,7 @@ Public Class Database_MANAGER : Implements IDisposable
 
                                     Else
                                         ' Recording today's date limits the reminder to the first
-                                        ' sign-in of each day by a DBCreate user.
+                                        ' sign-in of each day by an administrator.
                                         .FiscalYearReminder = Now.Date
                                         ShowFiscalYearReminder = True
                                     End If
@@ -233,17 +233,20 @@ Public Class Database_MANAGER : Implements IDisposable
 
                             'Assign other permissions based on permissions for this user
                             With .Access
-                                UserAccess(UserAccessTypes.DBCreate) = .Item(UserAccessTypes.DBCreate)
-                                UserAccess(UserAccessTypes.DBAdmin) = .Item(UserAccessTypes.DBAdmin) Or UserAccess(UserAccessTypes.DBCreate)
-                                UserAccess(UserAccessTypes.RecordsEdit) = .Item(UserAccessTypes.RecordsEdit) And .Item(UserAccessTypes.RecordsView) Or UserAccess(UserAccessTypes.DBAdmin)
-                                UserAccess(UserAccessTypes.DBEdit) = .Item(UserAccessTypes.DBEdit) And UserAccess(UserAccessTypes.RecordsEdit) Or UserAccess(UserAccessTypes.DBAdmin)
-                                UserAccess(UserAccessTypes.DBDelete) = .Item(UserAccessTypes.DBDelete) And UserAccess(UserAccessTypes.RecordsEdit) Or UserAccess(UserAccessTypes.DBAdmin)
-                                UserAccess(UserAccessTypes.DBCancel) = .Item(UserAccessTypes.DBCancel) And UserAccess(UserAccessTypes.RecordsEdit) Or UserAccess(UserAccessTypes.DBAdmin)
-                                UserAccess(UserAccessTypes.Finance) = .Item(UserAccessTypes.Finance) Or UserAccess(UserAccessTypes.DBAdmin)
-                                UserAccess(UserAccessTypes.FinanceEdit) = .Item(UserAccessTypes.FinanceEdit) And UserAccess(UserAccessTypes.Finance) Or UserAccess(UserAccessTypes.DBAdmin)
-                                ' FinanceClose follows DBCreate, not DBAdmin, so an administrator
-                                ' without DBCreate gets it only from the stored flag.
-                                UserAccess(UserAccessTypes.FinanceClose) = .Item(UserAccessTypes.FinanceClose) Or UserAccess(UserAccessTypes.DBCreate)
+                                UserAccess(UserAccessTypes.ADMIN) = .Item(UserAccessTypes.ADMIN)
+                                UserAccess(UserAccessTypes.FULL) = .Item(UserAccessTypes.FULL) Or UserAccess(UserAccessTypes.ADMIN)
+                                UserAccess(UserAccessTypes.EDIT_GENERAL) = .Item(UserAccessTypes.EDIT_GENERAL) And .Item(UserAccessTypes.VIEW_HOUSEHOLDS) Or UserAccess(UserAccessTypes.FULL)
+                                UserAccess(UserAccessTypes.EDIT_RE) = .Item(UserAccessTypes.EDIT_RE) And UserAccess(UserAccessTypes.EDIT_GENERAL) Or UserAccess(UserAccessTypes.FULL)
+                                UserAccess(UserAccessTypes.EDIT_MEMBERSHIP) = .Item(UserAccessTypes.EDIT_MEMBERSHIP) And UserAccess(UserAccessTypes.EDIT_GENERAL) Or UserAccess(UserAccessTypes.FULL)
+                                UserAccess(UserAccessTypes.EDIT_GROUPS_VOLUNTEERING) = .Item(UserAccessTypes.EDIT_GROUPS_VOLUNTEERING) And UserAccess(UserAccessTypes.EDIT_GENERAL) Or UserAccess(UserAccessTypes.FULL)
+                                UserAccess(UserAccessTypes.VIEW_TRANSACTIONS) = .Item(UserAccessTypes.VIEW_TRANSACTIONS) Or UserAccess(UserAccessTypes.FULL)
+                                UserAccess(UserAccessTypes.EDIT_TRANSACTIONS) = .Item(UserAccessTypes.EDIT_TRANSACTIONS) And UserAccess(UserAccessTypes.VIEW_TRANSACTIONS) Or UserAccess(UserAccessTypes.FULL)
+                                ' View households follows ADMIN, not FULL, so a full-access user
+                                ' without it gets it only from the stored flag.
+                                UserAccess(UserAccessTypes.VIEW_HOUSEHOLDS) = .Item(UserAccessTypes.VIEW_HOUSEHOLDS) Or UserAccess(UserAccessTypes.ADMIN)
+                                ' FormDatabaseUsers does not set these two, so they are taken as stored.
+                                UserAccess(UserAccessTypes.SEND_EMAIL) = .Item(UserAccessTypes.SEND_EMAIL)
+                                UserAccess(UserAccessTypes.OWNER) = .Item(UserAccessTypes.OWNER)
                             End With
                         End If
                     End With
@@ -254,20 +257,20 @@ Public Class Database_MANAGER : Implements IDisposable
                 End If
             Else
                 'This is session uses override for root user
-                UserAccess(UserAccessTypes.DBCreate) = True
-                UserAccess(UserAccessTypes.DBAdmin) = True
-                UserAccess(UserAccessTypes.RecordsEdit) = True
-                UserAccess(UserAccessTypes.DBEdit) = True
-                UserAccess(UserAccessTypes.DBCancel) = True
-                UserAccess(UserAccessTypes.DBDelete) = True
-                UserAccess(UserAccessTypes.Finance) = True
-                UserAccess(UserAccessTypes.FinanceEdit) = True
-                ' Even the root override does not grant FinanceClose.
-                UserAccess(UserAccessTypes.FinanceClose) = False
+                UserAccess(UserAccessTypes.ADMIN) = True
+                UserAccess(UserAccessTypes.FULL) = True
+                UserAccess(UserAccessTypes.EDIT_GENERAL) = True
+                UserAccess(UserAccessTypes.EDIT_RE) = True
+                UserAccess(UserAccessTypes.EDIT_GROUPS_VOLUNTEERING) = True
+                UserAccess(UserAccessTypes.EDIT_MEMBERSHIP) = True
+                UserAccess(UserAccessTypes.VIEW_TRANSACTIONS) = True
+                UserAccess(UserAccessTypes.EDIT_TRANSACTIONS) = True
+                ' Even the root override does not grant VIEW_HOUSEHOLDS.
+                UserAccess(UserAccessTypes.VIEW_HOUSEHOLDS) = False
             End If
         End While
 
-        If UserAccess(UserAccessTypes.Finance) Then
+        If UserAccess(UserAccessTypes.VIEW_TRANSACTIONS) Then
             'Access the spreadsheets that contain the Finance database tables
             FinanceDatabaseFile = AccessSpreadsheet(DBFILE_FINANCE)
             TransactionsDatabaseFile1 = AccessSpreadsheet(DBFILE_TRANSACTIONS1)
@@ -281,8 +284,8 @@ Public Class Database_MANAGER : Implements IDisposable
                 TransactionsDatabaseFile3 Is Nothing Or TransactionsDatabaseFile4 Is Nothing Or TransactionsDatabaseFile5 Is Nothing) Then
                 MsgBox("Access to financial transactions is not currently available." & Chr(13) & _
                        "If this problem persists, contact the database administrator.", MsgBoxStyle.OkOnly, My.Resources.DatabaseName)
-                UserAccess(UserAccessTypes.Finance) = False
-                UserAccess(UserAccessTypes.FinanceEdit) = False
+                UserAccess(UserAccessTypes.VIEW_TRANSACTIONS) = False
+                UserAccess(UserAccessTypes.EDIT_TRANSACTIONS) = False
             End If
         End If
 
@@ -299,7 +302,7 @@ Public Class Database_MANAGER : Implements IDisposable
         End If
         ' Edit rights need a writable sheet. A user allowed to edit a view-only sheet counts as a
         ' setup error and is not silently downgraded.
-        If UserAccess(UserAccessTypes.RecordsEdit) And RecordsDatabaseFile.ViewOnly Then
+        If UserAccess(UserAccessTypes.EDIT_GENERAL) And RecordsDatabaseFile.ViewOnly Then
             'User does not have sufficient access to the Google Sheet
             GoTo DatabaseSetupError
         End If
@@ -312,7 +315,7 @@ Public Class Database_MANAGER : Implements IDisposable
         End If
 
         ' Organizations are loaded only for users with finance access.
-        If UserAccess(UserAccessTypes.Finance) Then
+        If UserAccess(UserAccessTypes.VIEW_TRANSACTIONS) Then
             Organizations = New Database_Organizations
             colOpenDatabases.Add(Organizations) 'Add to the collection of open databases
             If Not Organizations.Initialize(RecordsDatabaseFile) Then
@@ -320,7 +323,7 @@ Public Class Database_MANAGER : Implements IDisposable
             End If
         End If
 
-        If UserAccess(UserAccessTypes.Finance) Then
+        If UserAccess(UserAccessTypes.VIEW_TRANSACTIONS) Then
             While FinanceDatabaseFile.IsLoading Or TransactionsDatabaseFile1.IsLoading Or TransactionsDatabaseFile2.IsLoading Or _
                   TransactionsDatabaseFile3.IsLoading Or TransactionsDatabaseFile4.IsLoading Or TransactionsDatabaseFile5.IsLoading
                 System.Threading.Thread.Sleep(10) 'Wait for the spreadsheets to load
@@ -335,7 +338,7 @@ Public Class Database_MANAGER : Implements IDisposable
                 TransactionsDatabaseFile3.IsNotAvailable Or TransactionsDatabaseFile4.IsNotAvailable Or TransactionsDatabaseFile5.IsNotAvailable Then
                 GoTo DatabaseError
             End If
-            If UserAccess(UserAccessTypes.FinanceEdit) AndAlso (FinanceDatabaseFile.ViewOnly Or TransactionsDatabaseFile1.ViewOnly Or TransactionsDatabaseFile2.ViewOnly Or _
+            If UserAccess(UserAccessTypes.EDIT_TRANSACTIONS) AndAlso (FinanceDatabaseFile.ViewOnly Or TransactionsDatabaseFile1.ViewOnly Or TransactionsDatabaseFile2.ViewOnly Or _
                 TransactionsDatabaseFile3.ViewOnly Or TransactionsDatabaseFile4.ViewOnly Or TransactionsDatabaseFile5.ViewOnly) Then
                 'User does not have sufficient access to the Google Sheets
                 GoTo DatabaseSetupError
@@ -350,14 +353,14 @@ Public Class Database_MANAGER : Implements IDisposable
 
 
         'Access verification: administrator permissions must include records and finance editing
-        If UserAccess(UserAccessTypes.DBAdmin) AndAlso (Not UserAccess(UserAccessTypes.RecordsEdit) Or UserAccess(UserAccessTypes.Finance) And Not UserAccess(UserAccessTypes.FinanceEdit)) Then
-            ' And binds tighter than Or. This fails when an administrator lacks RecordsEdit, or
-            ' has Finance without FinanceEdit.
+        If UserAccess(UserAccessTypes.FULL) AndAlso (Not UserAccess(UserAccessTypes.EDIT_GENERAL) Or UserAccess(UserAccessTypes.VIEW_TRANSACTIONS) And Not UserAccess(UserAccessTypes.EDIT_TRANSACTIONS)) Then
+            ' And binds tighter than Or. This fails when a full-access user lacks EDIT_GENERAL, or
+            ' has VIEW_TRANSACTIONS without EDIT_TRANSACTIONS.
             GoTo DatabasePermissionsError
         End If
 
         'Do backup if appropriate
-        If UserAccess(UserAccessTypes.DBCreate) Then
+        If UserAccess(UserAccessTypes.ADMIN) Then
             ' SetBackup may prompt and already calls BackgroundBackup. The second call starts
             ' nothing new while a worker exists.
             SetBackup()
@@ -375,7 +378,7 @@ Public Class Database_MANAGER : Implements IDisposable
             If ConstantContactInterface.Available Then
                 StartConstantContactSync()
                 StartBackgroundCCSync()
-            ElseIf UserAccess(UserAccessTypes.DBCreate) AndAlso WindowsVersion() >= MinimumWindowsVersion Then
+            ElseIf UserAccess(UserAccessTypes.ADMIN) AndAlso WindowsVersion() >= MinimumWindowsVersion Then
                 MsgBox("Please check Settings.", MsgBoxStyle.OkOnly, "Constant Contact")
                 ConstantContactCredentials.Enabled = False
                 Settings.UpdateConstantContactAccountInfo()

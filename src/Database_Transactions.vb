@@ -115,17 +115,17 @@ Public Class Database_Transactions : Implements IDisposable
         ' TransTypeNames is Shared and Collection rejects duplicate keys, so a second Initialize
         ' in the same process throws here.
         With TransTypeNames
-            .Add("CASH", key:=cTransType.eCash)
-            .Add("CHECK", key:=cTransType.eCheck)
-            .Add("BANK DEBIT", key:=cTransType.eBank)
-            .Add("CREDIT CARD", key:=cTransType.eCredit)
-            .Add("SECURITIES", key:=cTransType.eSecurities)
-            .Add("OTHER", key:=cTransType.eOther)
-            .Add("PLEDGE", key:=cTransType.ePledge)
-            .Add("VOID", key:=cTransType.eVoid)
-            .Add("EXEMPT", key:=cTransType.eExempt)
-            .Add("FEE", key:=cTransType.eFee)
-            .Add("FAILED", key:=cTransType.eFailed)
+            .Add("CASH", key:=TransTypes.Cash)
+            .Add("CHECK", key:=TransTypes.Check)
+            .Add("BANK DEBIT", key:=TransTypes.Debit)
+            .Add("CREDIT CARD", key:=TransTypes.CreditCard)
+            .Add("SECURITIES", key:=TransTypes.Securities)
+            .Add("OTHER", key:=TransTypes.Other)
+            .Add("PLEDGE", key:=TransTypes.Pledge)
+            .Add("VOID", key:=TransTypes.VOID)
+            .Add("EXEMPT", key:=TransTypes.Exempt)
+            .Add("FEE", key:=TransTypes.Fee)
+            .Add("FAILED", key:=TransTypes.FAILED)
         End With
 
         LastTransDate = Now

@@ -43,9 +43,28 @@ Public Enum TransTypes
     Exempt = 10
     LastTransID = 100 'DataBase setup file uses 100 to add new TransTypes.  This is the TransTypeID of the first database-defined TransType.  Values below this are hard-coded.
     ''' <summary>
-    ''' Fee is the only negative member, so it cannot equal any other value in this enum.
+    ''' Fee is the only negative type, and no report value below is -7, so it cannot equal any other value in this enum.
     ''' </summary>
     Fee = -7 'Not a real TransType, but used in RE section.
+    'Reports.DetailReport only (its type filter and totals), not stored types:
+    ALL = 0 'every transaction
+    AUTOPAY = -1 'Reports.AutoPayTrans
+    CONTRIBUTION = -2
+    DONATION = Debit 'the Bank Debit detail passes Debit
+    EXPENSE = CreditCard 'the Credit Card detail passes CreditCard
+    CASH_CONTRIBUTIONS = Pledge 'totals run Cash to here (8 has no name); these two show no deposit
+    CHECK_CONTRIBUTIONS = Exempt
+End Enum
+Public Enum EntryTypes
+    'Types Reports.TallyTransactions passes over; no transaction of this program has them
+    Flower = -3
+    Purchase_Order
+    Expenditure
+End Enum
+Public Enum ValueModes
+    'ValidateInput.IsNumber: whether zero (or blank) passes
+    Zero_Allowed
+    Zero_Not_Allowed
 End Enum
 Public Enum ScheduleFrequencies
     ''' <summary>

@@ -160,7 +160,7 @@ Public Class FormAutoPaySettings
                             ' Sums every existing pledge on the new fund for this donor, with no
                             ' date filter.
                             For Each T In Databases.Transactions(ThisDonor, Nothing, False)
-                                If T.TransType = EntryType.Pledge Then
+                                If T.TransType = TransTypes.Pledge Then
                                     For Each PledgeSE In T.SplitEntries
                                         If PledgeSE.Fund = NewFund Then
                                             CurrentPledgeAmount += PledgeSE.Amount
@@ -188,7 +188,7 @@ Public Class FormAutoPaySettings
                             If CurrentPledgeAmount < (NewPledgeAmount * NumberOfPayments) Then
                                 With Databases.Transactions.Add(ThisDonor)
                                     .TransDate = EffectiveDate.Value
-                                    .TransType = EntryType.Pledge
+                                    .TransType = TransTypes.Pledge
                                     With .AddSplitEntry
                                         .Fund = NewFund
                                         .Amount = Math.Round(NewPledgeAmount * NumberOfPayments - CurrentPledgeAmount)

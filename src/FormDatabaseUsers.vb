@@ -133,7 +133,7 @@ Public Class FormDatabaseUsers
               ' another mid-load; it runs once afterwards.
               Me.UpdatingAccess = True
               With .Access
-                Me.AdminAccess.Checked = .Item(DatabaseUser.AccessLevel.Administrator)
+                Me.AdminAccess.Checked = .Item(UserAccessTypes.ADMIN)
 
                 ' The signed-in user cannot remove their own administrator right or delete
                 ' themselves.
@@ -144,17 +144,17 @@ Public Class FormDatabaseUsers
                   Me.AdminAccess.Enabled = True
                 End If
 
-                Me.FullAccess.Checked = .Item(DatabaseUser.AccessLevel.FullAccess)
+                Me.FullAccess.Checked = .Item(UserAccessTypes.FULL)
                 ' Full access shows every limited right as checked, so unticking Full Access
                 ' starts from all rights granted.
-                Me.ViewHouseholds.Checked = .Item(DatabaseUser.AccessLevel.ViewHouseholds) Or Me.FullAccess.Checked
-                Me.EditGeneral.Checked = .Item(DatabaseUser.AccessLevel.EditGeneralInfo) Or Me.FullAccess.Checked
-                Me.EditRE.Checked = .Item(DatabaseUser.AccessLevel.EditREInfo) Or Me.FullAccess.Checked
-                Me.EditMembership.Checked = .Item(DatabaseUser.AccessLevel.EditMembershipInfo) Or Me.FullAccess.Checked
-                Me.EditGroupsVolunteering.Checked = .Item(DatabaseUser.AccessLevel.EditGroupsVolunteering) Or
+                Me.ViewHouseholds.Checked = .Item(UserAccessTypes.VIEW_HOUSEHOLDS) Or Me.FullAccess.Checked
+                Me.EditGeneral.Checked = .Item(UserAccessTypes.EDIT_GENERAL) Or Me.FullAccess.Checked
+                Me.EditRE.Checked = .Item(UserAccessTypes.EDIT_RE) Or Me.FullAccess.Checked
+                Me.EditMembership.Checked = .Item(UserAccessTypes.EDIT_MEMBERSHIP) Or Me.FullAccess.Checked
+                Me.EditGroupsVolunteering.Checked = .Item(UserAccessTypes.EDIT_GROUPS_VOLUNTEERING) Or
                                                     Me.FullAccess.Checked
-                Me.ViewTransactions.Checked = .Item(DatabaseUser.AccessLevel.ViewTransactions) Or Me.FullAccess.Checked
-                Me.EditTransactions.Checked = .Item(DatabaseUser.AccessLevel.EditTransactions) Or Me.FullAccess.Checked
+                Me.ViewTransactions.Checked = .Item(UserAccessTypes.VIEW_TRANSACTIONS) Or Me.FullAccess.Checked
+                Me.EditTransactions.Checked = .Item(UserAccessTypes.EDIT_TRANSACTIONS) Or Me.FullAccess.Checked
               End With
               Me.UpdatingAccess = False
 
@@ -306,15 +306,15 @@ Public Class FormDatabaseUsers
       .EmailAddress = Me.Email.Text
 
       With .Access
-        .Item(DatabaseUser.AccessLevel.Administrator) = Me.AdminAccess.Checked
-        .Item(DatabaseUser.AccessLevel.FullAccess) = Me.FullAccess.Checked
-        .Item(DatabaseUser.AccessLevel.ViewHouseholds) = Me.ViewHouseholds.Checked
-        .Item(DatabaseUser.AccessLevel.EditGeneralInfo) = Me.EditGeneral.Checked
-        .Item(DatabaseUser.AccessLevel.EditREInfo) = Me.EditRE.Checked
-        .Item(DatabaseUser.AccessLevel.EditMembershipInfo) = Me.EditMembership.Checked
-        .Item(DatabaseUser.AccessLevel.EditGroupsVolunteering) = Me.EditGroupsVolunteering.Checked
-        .Item(DatabaseUser.AccessLevel.ViewTransactions) = Me.ViewTransactions.Checked
-        .Item(DatabaseUser.AccessLevel.EditTransactions) = Me.EditTransactions.Checked
+        .Item(UserAccessTypes.ADMIN) = Me.AdminAccess.Checked
+        .Item(UserAccessTypes.FULL) = Me.FullAccess.Checked
+        .Item(UserAccessTypes.VIEW_HOUSEHOLDS) = Me.ViewHouseholds.Checked
+        .Item(UserAccessTypes.EDIT_GENERAL) = Me.EditGeneral.Checked
+        .Item(UserAccessTypes.EDIT_RE) = Me.EditRE.Checked
+        .Item(UserAccessTypes.EDIT_MEMBERSHIP) = Me.EditMembership.Checked
+        .Item(UserAccessTypes.EDIT_GROUPS_VOLUNTEERING) = Me.EditGroupsVolunteering.Checked
+        .Item(UserAccessTypes.VIEW_TRANSACTIONS) = Me.ViewTransactions.Checked
+        .Item(UserAccessTypes.EDIT_TRANSACTIONS) = Me.EditTransactions.Checked
       End With
 
       If Me.AddUser Then

@@ -194,7 +194,7 @@ Public Class FormEditNames
               With frmSelectList.SelectList
                 ' FindStringExact returns -1 when the initial letter is taken, which leaves
                 ' nothing preselected.
-                .SelectedIndex = .FindStringExact(Left(Response, 1))
+                .SelectedIndex = .FindStringExact(Strings.Left(Response, 1))
               End With
               If frmSelectList.ShowDialog = Windows.Forms.DialogResult.OK Then
                 .Items.Add(Households.AddAffiliationType(Response, frmSelectList.SelectList.SelectedItems(0).ToString))

@@ -59,7 +59,7 @@ Public Class FormTransaction
         CloseButton.Visible = False
 
         ' Users without transaction access can only view and close.
-        If UserAccess(Databases.UserAccessTypes.Transactions) = False Then
+        If UserAccess(UserAccessTypes.EDIT_TRANSACTIONS) = False Then
             SaveButton.Visible = False
             Cancel_Button.Visible = False
             CloseSeparator.Visible = False
@@ -108,7 +108,7 @@ Public Class FormTransaction
                 ShowTransaction()
             Case "Automatic Payment"
                 IsAutoPay = True
-                RemoveButton.Visible = UserAccess(Databases.UserAccessTypes.Transactions)
+                RemoveButton.Visible = UserAccess(UserAccessTypes.EDIT_TRANSACTIONS)
                 CloseButton.Visible = True
                 CloseSeparator.Visible = True
                 Date1_Label.Text = "Start Date"
@@ -160,7 +160,7 @@ Public Class FormTransaction
             Next X
             ' The NEW tab appears only while fewer than four tabs exist and only for users with
             ' transaction access. With four stored payments no NEW tab is offered.
-            If UserAccess(Databases.UserAccessTypes.Transactions) AndAlso .Count < cMaximumAutomaticPayments Then
+            If UserAccess(UserAccessTypes.EDIT_TRANSACTIONS) AndAlso .Count < cMaximumAutomaticPayments Then
                 .Add(AutoPayTabBarNew)
             End If
         End With
@@ -278,7 +278,7 @@ Public Class FormTransaction
                             CA.Checked = True
                         Case TransTypes.Check
                             CK.Checked = True
-                        Case TransTypes.AutomaticDebit
+                        Case TransTypes.Debit
                             AD.Checked = True
                         Case TransTypes.CreditCard
                             CC.Checked = True
@@ -410,7 +410,7 @@ Public Class FormTransaction
                 ' saving.
                 GoTo SaveTransaction
             ElseIf TotalAmt.Visible Then
-                If Not IsNumber(TotalAmt, ValueModes.Zero_Not_Allowed, False) Then
+                If Not ValidateInput.IsNumber(TotalAmt, ValueModes.Zero_Not_Allowed, False) Then
                     GoTo SaveCleanup
                 End If
             End If
@@ -419,19 +419,19 @@ Public Class FormTransaction
 
         If FundSplitFrame.Visible Then
 
-            If IsNumber(FundAmt_1, ValueModes.Zero_Allowed, False) = False Then
+            If ValidateInput.IsNumber(FundAmt_1, ValueModes.Zero_Allowed, False) = False Then
                 GoTo SaveCleanup
             End If
 
-            If IsNumber(FundAmt_2, ValueModes.Zero_Allowed, False) = False Then
+            If ValidateInput.IsNumber(FundAmt_2, ValueModes.Zero_Allowed, False) = False Then
                 GoTo SaveCleanup
             End If
 
-            If IsNumber(FundAmt_3, ValueModes.Zero_Allowed, False) = False Then
+            If ValidateInput.IsNumber(FundAmt_3, ValueModes.Zero_Allowed, False) = False Then
                 GoTo SaveCleanup
             End If
 
-            If IsNumber(FundAmt_4, ValueModes.Zero_Allowed, False) = False Then
+            If ValidateInput.IsNumber(FundAmt_4, ValueModes.Zero_Allowed, False) = False Then
                 GoTo SaveCleanup
             End If
 
@@ -611,7 +611,7 @@ SaveCleanup:
 
     Private Sub TotalAmt_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles TotalAmt.Validating
         If IsNotBlank(TotalAmt.Text) Then
-            If IsNumber(TotalAmt, ValueModes.Zero_Allowed, False) Then
+            If ValidateInput.IsNumber(TotalAmt, ValueModes.Zero_Allowed, False) Then
                 TotalAmt.Text = Format(ToDecimal(TotalAmt.Text), "#,##0.00;-#,##0.00")
                 ' When no split has been entered, the whole total goes to the first fund row.
                 If IsBlank(FundAmt_1.Text) And
@@ -630,7 +630,7 @@ SaveCleanup:
 
     Private Sub FundAmt1_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles FundAmt_1.Validating
         If IsNotBlank(FundAmt_1.Text) Then
-            If IsNumber(FundAmt_1, ValueModes.Zero_Allowed, False) Then
+            If ValidateInput.IsNumber(FundAmt_1, ValueModes.Zero_Allowed, False) Then
                 FundAmt_1.Text = Format(ToDecimal(FundAmt_1.Text), "#,##0.00;-#,##0.00")
                 If TotalAmt.Visible AndAlso IsNumeric(TotalAmt.Text) AndAlso
                    IsBlank(FundAmt_2.Text) AndAlso
@@ -652,7 +652,7 @@ SaveCleanup:
 
     Private Sub FundAmt2_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles FundAmt_2.Validating
         If IsNotBlank(FundAmt_2.Text) Then
-            If IsNumber(FundAmt_2, ValueModes.Zero_Allowed, False) Then
+            If ValidateInput.IsNumber(FundAmt_2, ValueModes.Zero_Allowed, False) Then
                 FundAmt_2.Text = Format(ToDecimal(FundAmt_2.Text), "#,##0.00;-#,##0.00")
                 If TotalAmt.Visible AndAlso IsNumeric(TotalAmt.Text) AndAlso
                    IsNumeric(FundAmt_1.Text) AndAlso
@@ -671,7 +671,7 @@ SaveCleanup:
 
     Private Sub FundAmt3_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles FundAmt_3.Validating
         If IsNotBlank(FundAmt_3.Text) Then
-            If IsNumber(FundAmt_3, ValueModes.Zero_Allowed, False) Then
+            If ValidateInput.IsNumber(FundAmt_3, ValueModes.Zero_Allowed, False) Then
                 FundAmt_3.Text = Format(ToDecimal(FundAmt_3.Text), "#,##0.00;-#,##0.00")
                 If TotalAmt.Visible AndAlso IsNumeric(TotalAmt.Text) AndAlso
                    IsNumeric(FundAmt_1.Text) AndAlso
@@ -690,7 +690,7 @@ SaveCleanup:
 
     Private Sub FundAmt4_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles FundAmt_4.Validating
         If IsNotBlank(FundAmt_4.Text) Then
-            If IsNumber(FundAmt_4, ValueModes.Zero_Allowed, False) Then
+            If ValidateInput.IsNumber(FundAmt_4, ValueModes.Zero_Allowed, False) Then
                 FundAmt_4.Text = Format(ToDecimal(FundAmt_4.Text), "#,##0.00;-#,##0.00")
             Else
                 e.Cancel = True

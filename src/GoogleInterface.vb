@@ -34,7 +34,7 @@ Public NotInheritable Class GoogleInterface
         Get
             If pCredential Is Nothing Then
                 Dim certificate As X509Certificate2 = New X509Certificate2(My.Resources.GoogleKeyFile, "notasecret", X509KeyStorageFlags.Exportable)
-                Dim initializer As New ServiceAccountCredential.Initializer(My.Resources.GoogleServiceAccountEmail)
+                Dim initializer As New ServiceAccountCredential.Initializer(My.Resources.GoogleServiceAccountEmail, If(My.Settings.GoogleServer = "", Nothing, My.Settings.GoogleServer & "token"))
                 With initializer
                     .Scopes = New String() {DriveService.Scope.Drive, SheetsService.Scope.Spreadsheets}
                     .FromCertificate(certificate)
@@ -76,8 +76,11 @@ Public NotInheritable Class GoogleInterface
         googleServiceInitializer.HttpClientInitializer = Credential
         googleServiceInitializer.ApplicationName = ApplicationName
 
-        ' Create Google Sheets API and Drive API service.
+        ' Create Google Sheets API and Drive API service. GoogleServer (blank for Google's own) is the
+        ' servers' base address, ending in "/"; Drive's paths lie under drive/v3/ and Sheets' under v4/.
+        googleServiceInitializer.BaseUri = If(My.Settings.GoogleServer = "", Nothing, My.Settings.GoogleServer & "drive/v3/")
         GoogleDriveService = New DriveService(googleServiceInitializer)
+        googleServiceInitializer.BaseUri = If(My.Settings.GoogleServer = "", Nothing, My.Settings.GoogleServer)
         GoogleSheetsService = New SheetsService(googleServiceInitializer)
 
         ' A token is requested up front so the first list request already carries one.

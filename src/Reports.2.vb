@@ -2,6 +2,7 @@ Option Compare Text
 
 Imports iTextSharp.text
 Imports iTextSharp.text.pdf
+Imports Collection = Microsoft.VisualBasic.Collection
 
 Partial Public Class Reports
 
@@ -297,12 +298,12 @@ Partial Public Class Reports
                         widths = {2.5F, 2.0F, 1.0F, 1.0F, 1.0F}
                 End Select
                 Select Case OutputFileType
-                    Case FileTypes.Spreadsheet
+                    Case FileTypes.CSV
                         ' Only the spreadsheet gets the labels as a data row; the PDF adds them as
                         ' its header row.
                         Rows.Insert(0, labels)
                         WriteToCSV(ReportFilename, DocName, Rows)
-                    Case FileTypes.Document
+                    Case FileTypes.PDF
                         Dim FundTypeTitle As String, Pdf As objPdfDocument, Table As objPDFtable, Cells() As objPDFtableCell, boldCells() As objPDFtableCell
                         Dim norborderCells() As objPDFtableCell
                         FundTypeTitle = " "

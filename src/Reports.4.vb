@@ -263,8 +263,8 @@ KickOut:
          TransOutput = New ArrayList
          ReDim totalrow(ColCount)
          totalrow(1) = "Totals"
-         ' Relies on the types from FEE to CASH_CONTRIBUTIONS being one contiguous run of values.
-         For i As Integer = TransTypes.FEE To TransTypes.CASH_CONTRIBUTIONS
+         ' Relies on the types from Cash to CASH_CONTRIBUTIONS being one contiguous run of values.
+         For i As Integer = TransTypes.Cash To TransTypes.CASH_CONTRIBUTIONS
             totalrow(3) = Database_Transactions.TransTypeNames(CStr(i))
             totalrow(4) = AsCurrency(Totals(i))
             TransOutput.Add(totalrow)

@@ -27,7 +27,7 @@ Partial Public Class Reports
         ' column 1 gains 150 and column 2 gains 100.
         Dim Running(Transactions.Funds.Count) As Decimal
 
-        For Each objThisTrans In Transactions.Item(ThisDonor, ThisFirstDate, False)
+        For Each objThisTrans In Transactions.DonorRecords(ThisDonor, ThisFirstDate, False)
             With objThisTrans
                 If CheckDateRange AndAlso Check.DateWithinRange(objThisTrans.TransDate, ThisFirstDate, ThisLastDate) = False Then Continue For
                 ' Irregular transactions are skipped before FoundTrans is set, so they never make
@@ -40,7 +40,7 @@ Partial Public Class Reports
                     With objThisSplit
                         'NOTE Fund Index 0 is NOT USED
                         Select Case objThisTrans.TransType
-                            Case EntryTypes.Withdrawl
+                            Case TransTypes.Pledge
                                 FundTotals(.Fund, 1) += .Amount
                                 Running(.Fund) -= .Amount
                                 If objThisTrans.AckDate.HasValue = False Then
@@ -58,7 +58,7 @@ Partial Public Class Reports
                                 End If
                             Case EntryTypes.Flower
                             Case EntryTypes.Purchase_Order, EntryTypes.Expenditure
-                            Case EntryTypes.Vendor
+                            Case TransTypes.Exempt
                                 ' Vendor splits add only to the count in column 4, never an
                                 ' amount.
                                 FundTotals(.Fund, 4) += 1

@@ -3,6 +3,7 @@ Option Compare Text
 Imports Microsoft.VisualBasic.FileIO.FileSystem
 Imports iTextSharp.text
 Imports iTextSharp.text.pdf
+Imports Collection = Microsoft.VisualBasic.Collection
 
 Partial Public Class Reports
 

@@ -58,6 +58,8 @@ Partial Public Class Reports
       OVERPAIDPLEDGES = 13
       UNACKPLEDGES = 14
       UNPAIDPLEDGES = 15
+      FEESDUE = 5
+      ATTENDEE = 6
    End Enum
 
    Private Enum TransactionGroups As Integer
@@ -132,7 +134,7 @@ Partial Public Class Reports
                   FundTotals(0, DupTransType) += .NetAmount
 
                   Select Case DupTransType
-                     Case TransactionTypes.CHECK, TransactionTypes.CASH
+                     Case TransTypes.Check, TransTypes.Cash
                         ' Only cash and check items are counted here. The count is not used in
                         ' this report but stays in FundTotals when Totals is set.
                         FundTotals(0, 0) += 1
@@ -176,7 +178,7 @@ Partial Public Class Reports
          GrandTot += FundTotals(0, i)
          ' The cash-plus-checks subtotal row goes directly after the CHECK type row, because types
          ' are listed in number order.
-         If i = TransactionTypes.CHECK Then
+         If i = TransTypes.Check Then
             'add cash subtotal line
             FundSum.Add({"T", "", "", "", AsCurrency(Decimal.Add(Deposit.TotalCash, Deposit.TotalChecks)), "", "", ""})
          End If
@@ -329,9 +331,9 @@ Partial Public Class Reports
          For i = .FirstTransaction To .LastTransaction
             With Databases.Transactions.Records(i)
                Select Case .TransType
-                  Case TransactionTypes.CASH
+                  Case TransTypes.Cash
                      Cash += .TotalAmount
-                  Case TransactionTypes.CHECK
+                  Case TransTypes.Check
                      ' Each check lists its reference number and full amount, with no fee taken
                      ' off.
                      ChkList.Add({"", "", .RefNum, AsCurrency(.TotalAmount), ""})

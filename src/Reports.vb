@@ -394,13 +394,13 @@ Optional MakeLabels As Boolean = False, Optional arguments() As Object = Nothing
                                           OptionsForm.TaxDedOnly.Checked,
                                           OptionsForm.PledgeOnly.Checked,
                                           OptionsForm.SelectedFunds.Checked,
-                                          PaymentMethod.Bank)
+                                          TransTypes.Debit)
                 Case CREDIT_CARD_TRANS_DETAIL
                     Report = DetailReport(OptionsForm.ActiveOnly.Checked,
                                           OptionsForm.TaxDedOnly.Checked,
                                           OptionsForm.PledgeOnly.Checked,
                                           OptionsForm.SelectedFunds.Checked,
-                                          PaymentMethod.CreditCard)
+                                          TransTypes.CreditCard)
                 Case DEPOSITS_SUMMARY
                     Report = DepositsSummary()
                 Case ACTIVE_AUTO_PAYMENTS

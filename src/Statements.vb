@@ -1,6 +1,7 @@
 Option Compare Text
 
 Imports iTextSharp.text.pdf
+Imports Collection = Microsoft.VisualBasic.Collection
 
 ''' <summary>
 ''' Builds pledge, contribution, fee and payment statements as PDFs. Create sets the shared fields

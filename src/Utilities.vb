@@ -130,6 +130,15 @@ Public Class ValidateInput
 
     End Function
 
+    ''' <summary>
+    ''' Zero_Not_Allowed also fails blank text and zero, which ToDecimal reads as 0, with the same
+    ''' message.
+    ''' </summary>
+    Public Shared Function IsNumber(ByVal control As TextBox, ByVal Mode As ValueModes, ByVal PositiveOnly As Boolean) As Boolean
+        If Mode = ValueModes.Zero_Allowed OrElse Value.ToDecimal(control.Text) <> 0 Then Return IsNumber(control, 0, PositiveOnly)
+        Return IsNumber(control, Integer.MaxValue, PositiveOnly)
+    End Function
+
     Public Shared Function MeetsMinimum(ByVal control As TextBox, ByVal MinValue As Integer) As Boolean
         With control
             ' Text that is not numeric counts as 0, so it fails only when MinValue is above 0.
@@ -444,6 +453,13 @@ Public Class Formatted
 End Class
 
 Public Class Utilities
+    ''' <summary>
+    ''' This class hides iTextSharp.text.Utilities where both are imported, so it passes the call on.
+    ''' </summary>
+    Public Shared Function InchesToPoints(ByVal inches As Single) As Single
+        Return iTextSharp.text.Utilities.InchesToPoints(inches)
+    End Function
+
     Public Shared Function AskToSaveChanges(ByVal caption As String) As Boolean
         Return MsgBox("Save your changes?", MsgBoxStyle.YesNo, caption) = MsgBoxResult.Yes
     End Function

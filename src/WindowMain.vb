@@ -169,20 +169,16 @@ Partial Public Class WindowMain
             End With
         Next
 
-        With PDFViewer
-            If .HelpViewer IsNot Nothing AndAlso Not .HelpViewer.IsDisposed Then .HelpViewer.Dispose()
-        End With
+        If PDFViewer.HelpViewer IsNot Nothing AndAlso Not PDFViewer.HelpViewer.IsDisposed Then PDFViewer.HelpViewer.Dispose()
 
-        With PDFViewer
-            If .PrintViewer IsNot Nothing Then
-                If Not .PrintViewer.IsDisposed Then .PrintViewer.Dispose()
-                ' Delete failures are ignored so that a file still held open cannot stop the
-                ' program from closing.
-                For Each PrintFilename As String In .PrintedFiles
-                    Try : My.Computer.FileSystem.DeleteFile(PrintFilename) : Catch : End Try
-                Next
-            End If
-        End With
+        If PDFViewer.PrintViewer IsNot Nothing Then
+            If Not PDFViewer.PrintViewer.IsDisposed Then PDFViewer.PrintViewer.Dispose()
+            ' Delete failures are ignored so that a file still held open cannot stop the
+            ' program from closing.
+            For Each PrintFilename As String In PDFViewer.PrintedFiles
+                Try : My.Computer.FileSystem.DeleteFile(PrintFilename) : Catch : End Try
+            Next
+        End If
 
     End Sub
 
@@ -273,7 +269,7 @@ Partial Public Class WindowMain
         PDFViewer.ShowUserGuide()
     End Sub
 
-    Private Sub TestValidate(ByVal sender As Object, ByVal e As EventArgs)
+    Friend Sub TestValidate(ByVal sender As Object, ByVal e As EventArgs)
         If CheckSave() Then
             StatusBarManager.Wait("validating")
             Call ValidateData.Transactions()
@@ -281,7 +277,7 @@ Partial Public Class WindowMain
         End If
     End Sub
 
-    Private Sub TestAudit(ByVal sender As Object, ByVal e As EventArgs)
+    Friend Sub TestAudit(ByVal sender As Object, ByVal e As EventArgs)
         If CheckSave() Then
             StatusBarManager.Wait("creating audit reports")
             Call ValidateData.Audit()

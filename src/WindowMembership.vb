@@ -26,7 +26,7 @@ Public Class WindowMembership : Inherits Form
 
         ' Administration Tab Page
 
-        If UserAccess(UserAccessLevels.ADMINISTRATION) Then
+        If UserAccess(UserAccessTypes.ADMIN) Then
             With AdminList.Items
                 .Add("Broadcast Email List", Nothing, AddressOf EmailLists.CreateBulk)
                 .Add("Edit Affiliation Types", Nothing, AddressOf DataMaintenance.Membership)
@@ -40,7 +40,7 @@ Public Class WindowMembership : Inherits Form
         End If
 
         'User with restricted rights cannot modify records.
-        If UserAccess(UserAccessLevels.MEMBERSHIP) Then
+        If UserAccess(UserAccessTypes.EDIT_MEMBERSHIP) Then
             ' Only membership-level users can save, so the save buttons' Visible state also marks
             ' whether edits are allowed.
             CanRestore = True

@@ -40,13 +40,13 @@ Partial Public Class WindowRecords
 
             With ThisCongregant
                 If ID = "M" Then
-                    If Not Database_MANAGER.UserAccess(AccessType.MEMBERSHIP) Then
+                    If Not Database_MANAGER.UserAccess(UserAccessTypes.EDIT_MEMBERSHIP) Then
                         If .IsNew Then
                             MsgBox("You do not have permission to add a Member.", , "Affiliation")
                             Exit Function
                         ElseIf Not .IsMember Then
                             MsgBox("You do not have permission to change affiliation to Member.", , "Affiliation")
-                            Affiliation.Text = Databases.Households.AffiliationType(.AffiliationType)
+                            Affiliation.Text = Databases.Households.AffiliationTypeName(.AffiliationType)
                             Exit Function
                         End If
                     End If
@@ -55,16 +55,16 @@ Partial Public Class WindowRecords
                     If (Not ValidateInput.IsDate(SignedBook, True, True, False)) Then Exit Function
                 Else
                     If .IsMember Then
-                        If Not Database_MANAGER.UserAccess(AccessType.MEMBERSHIP) Then
+                        If Not Database_MANAGER.UserAccess(UserAccessTypes.EDIT_MEMBERSHIP) Then
                             MsgBox("You do not have permission to change the affiliation of a Member.", , .Name)
-                            Affiliation.Text = Databases.Households.AffiliationType(.AffiliationType)
+                            Affiliation.Text = Databases.Households.AffiliationTypeName(.AffiliationType)
                             Exit Function
 
                         ElseIf MsgBox("Change the affiliation of this Member?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, .Name) = MsgBoxResult.Yes Then
                             Close = True
 
                         Else
-                            Affiliation.Text = Databases.Households.AffiliationType(.AffiliationType)
+                            Affiliation.Text = Databases.Households.AffiliationTypeName(.AffiliationType)
                         End If
                     End If
                 End If
@@ -449,10 +449,10 @@ Partial Public Class WindowRecords
                     .Grade = Trim(Grade.Text)
                     .School = School.Text
                     .FirstYear = StartYear.Text
-                    .OWLYear(YearTerm.FIRST) = OWLYear1.Text
-                    .OWLYear(YearTerm.SECOND) = OWLYear2.Text
-                    .OWLYear(YearTerm.THIRD) = OWLYear3.Text
-                    .OWLYear(YearTerm.FOURTH) = OWLYear4.Text
+                    .OWLYear(1) = OWLYear1.Text
+                    .OWLYear(2) = OWLYear2.Text
+                    .OWLYear(3) = OWLYear3.Text
+                    .OWLYear(4) = OWLYear4.Text
                     .COAYear = COAYear.Text
 
                     .Alert = Alert.Checked
@@ -528,7 +528,7 @@ Partial Public Class WindowRecords
         SaveHousehold = True
         ' The mail lists are rebuilt only for users with mail-list access and only after a
         ' congregant e-mail edit.
-        If Database_MANAGER.UserAccess(AccessType.MAIL_LISTS) And CongEmailChanged Then
+        If Database_MANAGER.UserAccess(UserAccessTypes.EDIT_GENERAL) And CongEmailChanged Then
             EmailLists.Create(True)
             Databases.Settings.CongregantEmailChanged = True
         End If
@@ -571,7 +571,7 @@ Partial Public Class WindowRecords
             'CONSTITUTION (I, D)
             With Affiliation
                 .SelectedIndex = -1
-                .Text = Databases.Households.AffiliationType(ThisCongregant.AffiliationType)
+                .Text = Databases.Households.AffiliationTypeName(ThisCongregant.AffiliationType)
             End With
 
             AffiliationYear.Text = CStr(IIf(.AffiliationYear > 0, .AffiliationYear, ""))
@@ -807,7 +807,7 @@ Partial Public Class WindowRecords
             StatusBarManager.Retrieving()
             'CongAssignmentType Button on Toolbar = group icon
             Using FormGroup As New FormChecklist(CheckListStartupPosition, "Groups", Databases.Households.GroupCategories(), Databases.Households.Groups(),
-                                                 AssignmentTypes.GROUP, ThisCongregant, Database_MANAGER.UserAccess(AccessType.GROUPS))
+                                                 AssignmentTypes.GROUP, ThisCongregant, Database_MANAGER.UserAccess(UserAccessTypes.EDIT_GROUPS_VOLUNTEERING))
                 StatusBarManager.Clear()
                 FormGroup.ShowDialog()
             End Using
@@ -819,7 +819,7 @@ Partial Public Class WindowRecords
             StatusBarManager.Retrieving()
             'CongAssignmentType Button on Toolbar = handshake icon
             Using FormVolunteering As New FormChecklist(CheckListStartupPosition, "Groups", Databases.Households.VolunteeringCategories(), Databases.Households.Volunteering(),
-                                                        AssignmentTypes.VOLUNTEERING, ThisCongregant, Database_MANAGER.UserAccess(AccessType.GROUPS))
+                                                        AssignmentTypes.VOLUNTEERING, ThisCongregant, Database_MANAGER.UserAccess(UserAccessTypes.EDIT_GROUPS_VOLUNTEERING))
                 StatusBarManager.Clear()
                 FormVolunteering.ShowDialog()
             End Using
@@ -830,7 +830,7 @@ Partial Public Class WindowRecords
         If CheckSave(True) Then
             StatusBarManager.Retrieving()
             Using InterestsForm As New FormChecklist(CheckListStartupPosition, "Interests", Databases.Households.Interests, ThisCongregant.Interests,
-                                                     ThisCongregant, Database_MANAGER.UserAccess(AccessType.MEMBERSHIP) Or Database_MANAGER.UserAccess(AccessType.SUPPORT))
+                                                     ThisCongregant, Database_MANAGER.UserAccess(UserAccessTypes.EDIT_MEMBERSHIP) Or Database_MANAGER.UserAccess(UserAccessTypes.EDIT_RE))
                 StatusBarManager.Clear()
                 ' The congregant is written back only when the checklist closes with OK.
                 If InterestsForm.ShowDialog() = DialogResult.OK Then ThisCongregant.Update()
@@ -842,7 +842,7 @@ Partial Public Class WindowRecords
         If CheckSave(True) Then
             StatusBarManager.Retrieving()
             Using SkillsForm As New FormChecklist(CheckListStartupPosition, "Skills", Databases.Households.Skills, ThisCongregant.Skills,
-                                                  ThisCongregant, Database_MANAGER.UserAccess(AccessType.MEMBERSHIP) Or Database_MANAGER.UserAccess(AccessType.SUPPORT))
+                                                  ThisCongregant, Database_MANAGER.UserAccess(UserAccessTypes.EDIT_MEMBERSHIP) Or Database_MANAGER.UserAccess(UserAccessTypes.EDIT_RE))
                 StatusBarManager.Clear()
                 If SkillsForm.ShowDialog() = DialogResult.OK Then ThisCongregant.Update()
             End Using

@@ -40,7 +40,7 @@ Partial Public Class WindowRecords
                     .Items(TransMenuOptions.DepositInfo).Visible = False
                     .Items(TransMenuOptions.EditTrans).Visible = False
                     ' Pledges can only be voided, and only by users with delete rights.
-                    .Items(TransMenuOptions.RemoveTrans).Visible = Database_MANAGER.UserAccess(UserRights.delete_record)
+                    .Items(TransMenuOptions.RemoveTrans).Visible = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_TRANSACTIONS)
                     .Items(TransMenuOptions.ReverseOut).Visible = False
 
                     Dim PledgeInfo As objTransaction = Databases.Transactions.Records(ContribsHistory.SelectedItems(0).Tag)
@@ -56,7 +56,7 @@ Partial Public Class WindowRecords
 
                 Case TransTypes.Exempt, TransTypes.FAILED
                     'Nothing else
-                    If Database_MANAGER.UserAccess(UserRights.delete_record) Then
+                    If Database_MANAGER.UserAccess(UserAccessTypes.EDIT_TRANSACTIONS) Then
                         .Items(TransMenuOptions.FeeInfo).Visible = False
                         .Items(TransMenuOptions.DepositInfo).Visible = False
                         .Items(TransMenuOptions.AckDate).Visible = False
@@ -89,12 +89,12 @@ Partial Public Class WindowRecords
                         .Items(TransMenuOptions.DepositInfo).Text = "Deposit #" & CashInfo.DepositID
                         .Items(TransMenuOptions.EditTrans).Visible = False
                         .Items(TransMenuOptions.RemoveTrans).Visible = False
-                        .Items(TransMenuOptions.ReverseOut).Visible = Database_MANAGER.UserAccess(UserRights.delete_record)
+                        .Items(TransMenuOptions.ReverseOut).Visible = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_TRANSACTIONS)
 
                     Else
                         .Items(TransMenuOptions.DepositInfo).Text = "Not deposited"
-                        .Items(TransMenuOptions.EditTrans).Visible = Database_MANAGER.UserAccess(UserRights.delete_record)
-                        .Items(TransMenuOptions.RemoveTrans).Visible = Database_MANAGER.UserAccess(UserRights.delete_record)
+                        .Items(TransMenuOptions.EditTrans).Visible = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_TRANSACTIONS)
+                        .Items(TransMenuOptions.RemoveTrans).Visible = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_TRANSACTIONS)
                         .Items(TransMenuOptions.ReverseOut).Visible = False
                     End If
 

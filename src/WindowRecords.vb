@@ -76,4 +76,10 @@ Partial Public Class WindowRecords
     ' to the old place to close it.
     Private CheckListStartupPosition As Point
     'Used to keep track of if we can restore the record after saving.
+
+    Private Sub FormRecordWindow_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+        ' FormChecklist puts its right edge at this point, so it opens on screen along the right
+        ' edge of this window, level with its top.
+        CheckListStartupPosition = Me.PointToScreen(New Point(Me.ClientSize.Width, 0))
+    End Sub
 End Class

@@ -30,7 +30,7 @@ Public Class WindowSettings
         ShowAccountInfo()
         ' Months are added only for administrators, since the Administration page is removed
         ' otherwise. January at index 0 matches FirstMonthOfFiscalYear - 1.
-        If UserAccess(DatabaseAccessLevels.ADMINISTRATION) Then
+        If UserAccess(UserAccessTypes.ADMIN) Then
             With FirstMonth.Items
                 .AddRange(New String() _
                     {"January",
@@ -52,7 +52,7 @@ Public Class WindowSettings
 
         ' Without email rights the Email page is removed, so its save and lock paths are never
         ' reached.
-        If UserAccess(DatabaseAccessLevels.SEND_EMAIL) = False Then
+        If UserAccess(UserAccessTypes.SEND_EMAIL) = False Then
             SettingsPages.TabPages.Remove(EmailPage)
         End If
         ' Start with no pending changes, so closing right away does not prompt.
@@ -232,17 +232,17 @@ Public Class WindowSettings
         If AdminFormChanged Then
             ' The first failing check exits before anything is written, so a partial save never
             ' happens.
-            If Not IsEmailAddress(Org_Email) Then Exit Function
-            If Not IsNumber(MinPledge, 0, True) Then Exit Function
-            If Not IsNumber(MinUnpaid, 0, True) Then Exit Function
-            If Not IsNumber(BDTransFee, 0, True) Then Exit Function
-            If Not IsNumber(BDPercFee, 0, True) Then Exit Function
-            If Not IsNumber(CCTransFee, 0, True) Then Exit Function
-            If Not IsNumber(CCPercFee, 0, True) Then Exit Function
+            If Not ValidateInput.IsEmailAddress(Org_Email) Then Exit Function
+            If Not ValidateInput.IsNumber(MinPledge, 0, True) Then Exit Function
+            If Not ValidateInput.IsNumber(MinUnpaid, 0, True) Then Exit Function
+            If Not ValidateInput.IsNumber(BDTransFee, 0, True) Then Exit Function
+            If Not ValidateInput.IsNumber(BDPercFee, 0, True) Then Exit Function
+            If Not ValidateInput.IsNumber(CCTransFee, 0, True) Then Exit Function
+            If Not ValidateInput.IsNumber(CCPercFee, 0, True) Then Exit Function
             If CCEnabled.Checked Then
-                If Not IsNotBlank(CCUsername) Then Exit Function
-                If Not IsNotBlank(CCPassword) Then Exit Function
-                If Not IsNotBlank(CCAPIKey) Then Exit Function
+                If Not ValidateInput.IsNotBlank(CCUsername) Then Exit Function
+                If Not ValidateInput.IsNotBlank(CCPassword) Then Exit Function
+                If Not ValidateInput.IsNotBlank(CCAPIKey) Then Exit Function
                 ' A different username means a different account. After the save it triggers a
                 ' full-reset sync, and declining abandons the whole save.
                 If CCUsername.Text <> ConstantContactCredentials.Username Then
@@ -448,16 +448,16 @@ Public Class WindowSettings
             ' Fields are validated only when email is enabled. Disabling email saves the fields as
             ' they stand.
             If EnableEmail.Checked Then
-                If Not IsNotBlank(SMTPServer) Then Exit Function
-                If Not MeetsMinimum(SMTPPort, 1) Then Exit Function
-                If Not IsNotBlank(SenderName) Then Exit Function
-                If Not IsEmailAddress(SenderEmail) Then Exit Function
-                If Not IsEmailAddress(ReplyTo) Then Exit Function
+                If Not ValidateInput.IsNotBlank(SMTPServer) Then Exit Function
+                If Not ValidateInput.MeetsMinimum(SMTPPort, 1) Then Exit Function
+                If Not ValidateInput.IsNotBlank(SenderName) Then Exit Function
+                If Not ValidateInput.IsEmailAddress(SenderEmail) Then Exit Function
+                If Not ValidateInput.IsEmailAddress(ReplyTo) Then Exit Function
                 If SMTPAuthReqd.Checked Then
-                    If Not IsNotBlank(SMTPUserID) Then Exit Function
-                    If Not IsNotBlank(SMTPPassword) Then Exit Function
+                    If Not ValidateInput.IsNotBlank(SMTPUserID) Then Exit Function
+                    If Not ValidateInput.IsNotBlank(SMTPPassword) Then Exit Function
                 End If
-                If Not MeetsMinimum(SMTPTimeout, 1) Then Exit Function
+                If Not ValidateInput.MeetsMinimum(SMTPTimeout, 1) Then Exit Function
             End If
 
             Dim CurrentUser As objDatabaseUser = Databases.Settings.CurrentDatabaseUser
@@ -541,31 +541,31 @@ Public Class WindowSettings
 
         ' Password changes need the Users lock, so the button is disabled while that data is
         ' locked.
-        ChangePasswordButton.Enabled = Not Databases.Settings.IsLocked(DataElements.Users)
+        ChangePasswordButton.Enabled = Not Databases.Settings.DataIsLocked(DataElements.Users)
         AccountUsername.Text = SignedInUserID
         With AccessList.Items
             .Clear()
             ' Levels are checked from highest down. Owner and Administrator show a single line,
             ' and lower levels list each right with sub-rights indented.
-            If UserAccess(DatabaseAccessLevels.OWNER) Then
+            If UserAccess(UserAccessTypes.OWNER) Then
                 .Add("Owner")
                 ChangePasswordButton.Visible = False
-            ElseIf UserAccess(DatabaseAccessLevels.ADMINISTRATION) Then
+            ElseIf UserAccess(UserAccessTypes.ADMIN) Then
                 .Add("Administrator")
-            ElseIf UserAccess(DatabaseAccessLevels.FULL_ACCESS) Then
+            ElseIf UserAccess(UserAccessTypes.FULL) Then
                 .Add("View and edit all information")
-                If UserAccess(DatabaseAccessLevels.SEND_EMAIL) Then
+                If UserAccess(UserAccessTypes.SEND_EMAIL) Then
                     .Add("Send email")
                 End If
             Else
-                If UserAccess(DatabaseAccessLevels.HOUSEHOLDS) Then .Add("View household records")
-                If UserAccess(DatabaseAccessLevels.HOUSEHOLD_GENERAL) Then .Add("  Edit general information")
-                If UserAccess(DatabaseAccessLevels.HOUSEHOLD_MEMBERSHIP) Then .Add("  Edit membership information")
-                If UserAccess(DatabaseAccessLevels.HOUSEHOLD_GROUP_MEMBERSHIP) Then .Add("  Edit groups/volunteering")
-                If UserAccess(DatabaseAccessLevels.HOUSEHOLD_RE) Then .Add("  Edit RE information")
-                If UserAccess(DatabaseAccessLevels.CONTRIBUTIONS) Then .Add("View financial contributions")
-                If UserAccess(DatabaseAccessLevels.CONTRIBUTIONS_FINANCIAL) Then .Add("  Edit financial contributions")
-                If UserAccess(DatabaseAccessLevels.SEND_EMAIL) Then .Add("Send email")
+                If UserAccess(UserAccessTypes.VIEW_HOUSEHOLDS) Then .Add("View household records")
+                If UserAccess(UserAccessTypes.EDIT_GENERAL) Then .Add("  Edit general information")
+                If UserAccess(UserAccessTypes.EDIT_MEMBERSHIP) Then .Add("  Edit membership information")
+                If UserAccess(UserAccessTypes.EDIT_GROUPS_VOLUNTEERING) Then .Add("  Edit groups/volunteering")
+                If UserAccess(UserAccessTypes.EDIT_RE) Then .Add("  Edit RE information")
+                If UserAccess(UserAccessTypes.VIEW_TRANSACTIONS) Then .Add("View financial contributions")
+                If UserAccess(UserAccessTypes.EDIT_TRANSACTIONS) Then .Add("  Edit financial contributions")
+                If UserAccess(UserAccessTypes.SEND_EMAIL) Then .Add("Send email")
             End If
         End With
 

@@ -8,7 +8,7 @@ Imports iTextSharp.text.pdf.draw
 ''' that class's fonts as they were.
 ''' </summary>
 Public Class BaseFont
-    Public Shared FontFamily As Font.FontFamily = Font.FontFamily.HELVETICA
+    Public Shared FontFamily As Integer = Font.HELVETICA
 End Class
 
 ''' <summary>
@@ -69,12 +69,11 @@ Public Class FontSize8
 Public Class PDFColor
     Public Shared BLACK As BaseColor = BaseColor.BLACK
     Public Shared BLUE As BaseColor = BaseColor.BLUE
-    Public Shared LIGHT_GRAY As BaseColor = BaseColor.LIGHT_GRAY
+    Public Shared LIGHT_GRAY As BaseColor = BaseColor.LightGray
 End Class
 
 
 Public Class PDFPageSize
-        Inherits PageSize
 
     End Class
 
@@ -345,12 +344,12 @@ Public Class objPdfDocument
         With MakeSpacedParagraph
             ' Set before adding text, because strings added to a paragraph take its font.
             .Font = TextFont
-            .Add(Text1)
+            .Add(New Chunk(Text1, TextFont))
             .Add(New Chunk(Separator))
-            .Add(Text2)
+            .Add(New Chunk(Text2, TextFont))
             If Text3.Length > 0 Then
                 .Add(New Chunk(Separator))
-                .Add(Text3)
+                .Add(New Chunk(Text3, TextFont))
             End If
         End With
     End Function

@@ -85,6 +85,12 @@ Public Class objAssignment
         End Set
     End Property
 
+    Default Public ReadOnly Property Item(indexval As Integer) As Boolean
+        Get
+            Return Attended(indexval)
+        End Get
+    End Property
+
     Public ReadOnly Property TotalAttended() As Integer
         Get
             'Sum all days attended.

@@ -201,7 +201,7 @@ Partial Public Class objIndividual
          ' Age stays Nothing. Days are divided by 365.25 and truncated: 3652 days gives 9.998, so
          ' the age is 9.
          If BirthDate.HasValue AndAlso BirthDate.Value.Year <> DefaultCongregantBirthYear Then
-            Age = CInt(Int(DateDiff(DateInterval.Day, BirthDate, Now()) / 365.25))
+            Age = CInt(Int(DateDiff(DateInterval.Day, BirthDate.Value, Now()) / 365.25))
          End If
       End Get
    End Property
@@ -300,6 +300,27 @@ Partial Public Class objIndividual
       Set(value As String)
          pOWLYear(indexval) = value
       End Set
+   End Property
+
+   Public ReadOnly Property Year1Code As String
+      Get
+         Return OWLYear(1)
+      End Get
+   End Property
+   Public ReadOnly Property Year2Code As String
+      Get
+         Return OWLYear(2)
+      End Get
+   End Property
+   Public ReadOnly Property Year3Code As String
+      Get
+         Return OWLYear(3)
+      End Get
+   End Property
+   Public ReadOnly Property Year4Code As String
+      Get
+         Return OWLYear(4)
+      End Get
    End Property
 
    Public Overrides ReadOnly Property EmailAddressList As Collection
