@@ -513,7 +513,7 @@ Public Class FormDatabaseUsers
                   "Username: " & .UserName & vbCrLf &
                   "See separate email for temporary password" & vbCrLf &
                   "To set up database access "
-            With My.Application
+            With CObj(My.Application)        ' Late-bound, as in Utilities.VersionID
               If .IsNetworkDeployed Then
                 ' Swaps the deployment file name in the update location for the setup page,
                 ' ignoring case.

@@ -563,7 +563,8 @@ Public Class Utilities
     End Function
 
     Public Shared Function VersionID() As String
-        With My.Application
+        ' Late-bound: Mono has no ClickOnce deployment type, and a method naming it does not load there.
+        With CObj(My.Application)
             ' Network-deployed copies report the deployment version, and other copies report the
             ' assembly version.
             If .IsNetworkDeployed Then

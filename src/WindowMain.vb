@@ -10,6 +10,10 @@ Partial Public Class WindowMain
         ' This call is required by the designer.
         InitializeComponent()
 
+        ' Mono only: its Form.OnLayout skips docking the children of an AutoSize form that is at its
+        ' preferred size, which leaves the MDI client area empty and resizes the Records window forever.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then Me.AutoSize = False
+
         Me.Text = Database_MANAGER.DatabaseFullName & " - " & Database_MANAGER.SignedInUserID
 
         ' Initialize status bar here to assure that there is an instance available from the beginning.
@@ -53,7 +57,8 @@ Partial Public Class WindowMain
         ' screen.
         My.Settings.MainFormLoadingComplete = True
 
-        With My.Application
+        ' Late-bound: Mono has no ClickOnce deployment type, and a method naming it does not load there.
+        With CObj(My.Application)
             If .IsNetworkDeployed Then
                 ' On the first run after a deployment, the about message replaces the update
                 ' check.
@@ -287,7 +292,7 @@ Partial Public Class WindowMain
 
     Private Sub ShowAboutMessage()
         Dim VersionMessage As String
-        Dim ThisApplication As Microsoft.VisualBasic.ApplicationServices.WindowsFormsApplicationBase = My.Application
+        Dim ThisApplication As Object = My.Application      ' Late-bound, as in MainWindow_Shown
 
         Dim Notice As String = ""
         If ThisApplication.IsNetworkDeployed Then
