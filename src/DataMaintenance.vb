@@ -150,10 +150,11 @@ Public Class DataMaintenance
                                        .Order = i
                                        Dim newSchedule As objSchedule = .Schedule
                                        ' A changed schedule is copied to every active class in
-                                       ' this category. A schedule of none is never pushed down.
+                                       ' this category. A schedule of none is never pushed down. A new category has
+                                       ' no ID, and no class, until its Update below.
                                        If newSchedule.Changed AndAlso Not newSchedule.IsNone Then
                                            For Each clsREact In objActiveClasses
-                                               If clsREact.CategoryID = .ID Then
+                                               If clsREact.CategoryID = .ID AndAlso .ID <> "" Then
                                                    newSchedule.CopyTo(clsREact.Schedule)
                                                    clsREact.Schedule.Refresh()
                                                    clsREact.Update()

@@ -222,7 +222,7 @@ Public Class Database_MANAGER : Implements IDisposable
 
                                     Else
                                         ' Recording today's date limits the reminder to the first
-                                        ' sign-in of each day by an administrator.
+                                        ' sign-in of each day by an ADMIN user.
                                         .FiscalYearReminder = Now.Date
                                         ShowFiscalYearReminder = True
                                     End If
@@ -241,12 +241,9 @@ Public Class Database_MANAGER : Implements IDisposable
                                 UserAccess(UserAccessTypes.EDIT_GROUPS_VOLUNTEERING) = .Item(UserAccessTypes.EDIT_GROUPS_VOLUNTEERING) And UserAccess(UserAccessTypes.EDIT_GENERAL) Or UserAccess(UserAccessTypes.FULL)
                                 UserAccess(UserAccessTypes.VIEW_TRANSACTIONS) = .Item(UserAccessTypes.VIEW_TRANSACTIONS) Or UserAccess(UserAccessTypes.FULL)
                                 UserAccess(UserAccessTypes.EDIT_TRANSACTIONS) = .Item(UserAccessTypes.EDIT_TRANSACTIONS) And UserAccess(UserAccessTypes.VIEW_TRANSACTIONS) Or UserAccess(UserAccessTypes.FULL)
-                                ' View households follows ADMIN, not FULL, so a full-access user
-                                ' without it gets it only from the stored flag.
-                                UserAccess(UserAccessTypes.VIEW_HOUSEHOLDS) = .Item(UserAccessTypes.VIEW_HOUSEHOLDS) Or UserAccess(UserAccessTypes.ADMIN)
-                                ' FormDatabaseUsers does not set these two, so they are taken as stored.
-                                UserAccess(UserAccessTypes.SEND_EMAIL) = .Item(UserAccessTypes.SEND_EMAIL)
-                                UserAccess(UserAccessTypes.OWNER) = .Item(UserAccessTypes.OWNER)
+                                ' SEND_EMAIL follows ADMIN, not FULL, so a full-access user without
+                                ' ADMIN gets it only from the stored flag.
+                                UserAccess(UserAccessTypes.SEND_EMAIL) = .Item(UserAccessTypes.SEND_EMAIL) Or UserAccess(UserAccessTypes.ADMIN)
                             End With
                         End If
                     End With
@@ -265,8 +262,8 @@ Public Class Database_MANAGER : Implements IDisposable
                 UserAccess(UserAccessTypes.EDIT_MEMBERSHIP) = True
                 UserAccess(UserAccessTypes.VIEW_TRANSACTIONS) = True
                 UserAccess(UserAccessTypes.EDIT_TRANSACTIONS) = True
-                ' Even the root override does not grant VIEW_HOUSEHOLDS.
-                UserAccess(UserAccessTypes.VIEW_HOUSEHOLDS) = False
+                ' Even the root override does not grant SEND_EMAIL.
+                UserAccess(UserAccessTypes.SEND_EMAIL) = False
             End If
         End While
 

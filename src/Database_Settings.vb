@@ -161,7 +161,7 @@ Public Class Database_Settings : Implements IDisposable
 
     ''' <summary>
     ''' Row numbers within the ConstantContactAccountInfo column. UpdateConstantContactAccountInfo
-    ''' writes that column as a whole.
+    ''' writes rows 1-4 of that column and leaves these.
     ''' </summary>
     Private Enum CCInfoFields
         ConstantContactDefaultListID = 5
@@ -440,8 +440,11 @@ Public Class Database_Settings : Implements IDisposable
 
     Public Sub UpdateConstantContactAccountInfo()
 
-        'Write the current settings into the database
-        SettingsDB.WriteColumn(SettingsColumns.ConstantContactAccountInfo, ConstantContactCredentials.SaveToRecord)
+        'Write the current settings into the database, cell by cell so rows 5-7 (CCInfoFields) are kept
+        Dim record() As String = ConstantContactCredentials.SaveToRecord
+        For row As Integer = 1 To UBound(record)
+            SettingsDB.WriteCell(row, SettingsColumns.ConstantContactAccountInfo, record(row))
+        Next
 
     End Sub
 

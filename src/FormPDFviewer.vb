@@ -52,6 +52,8 @@ Public Class FormPDFviewer
                 Next
             End Using
             PageText.Text = MultilineStringWIN(Pages.ToString)
+            ' An empty selection, so the text is not all selected when the box first takes the focus.
+            PageText.Select(0, 0)
         Catch ex As Exception
             ExceptionHandling.Log(ex, "FormPDFviewer.New:" & FileName)
             MsgBox("Unable to read document.", MsgBoxStyle.OkOnly, My.Computer.FileSystem.GetName(FileName))

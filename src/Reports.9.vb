@@ -174,7 +174,7 @@ Partial Public Class Reports
 
       'by type
       For i = 1 To Databases.Transactions.DepositTypes.Count
-         FundSum.Add({"", "", "", Databases.Transactions.DepositTypes.Item(i).Name, AsCurrency(FundTotals(0, i)), "", "", ""})
+         FundSum.Add({"", "", "", CStr(Databases.Transactions.DepositTypes.Item(i).Name), AsCurrency(FundTotals(0, i)), "", "", ""})
          GrandTot += FundTotals(0, i)
          ' The cash-plus-checks subtotal row goes directly after the CHECK type row, because types
          ' are listed in number order.

@@ -139,7 +139,7 @@ Public Class ValidateData
         Else
           ThisType = "Inactive"
         End If
-        CSVrows.Add({"", .ID, ThisType, .Pledges, .Contributions})
+        CSVrows.Add({"", .ID, ThisType, CStr(.Pledges), CStr(.Contributions)})
       End With
     Next
     WriteToCSV(Constants.USERPATH_REPORTS & "Audit-Totals by Donor.csv", "Audit-Totals by Donor", CSVrows)
@@ -171,7 +171,7 @@ Public Class ValidateData
     CSVrows.Add({"", "Fund", "Pledges", "Contributions"})
     For Each ThisTotal As objTotals In AuditTotals
       With ThisTotal
-        CSVrows.Add({"", DirectCast(Databases.Transactions.Funds(ThisTotal.ID), objFund).Name, .Pledges, .Contributions})
+        CSVrows.Add({"", DirectCast(Databases.Transactions.Funds(ThisTotal.ID), objFund).Name, CStr(.Pledges), CStr(.Contributions)})
       End With
     Next
     WriteToCSV(Constants.USERPATH_REPORTS & "Audit-Totals by Fund.csv", "Audit-Totals by Fund", CSVrows)

@@ -69,8 +69,9 @@ Public Class WindowEducation
             .Add("RE Teachers", Nothing, AddressOf Labels.Create)
         End With
 
-        ' Placed after ReportsList1 is filled, so its width includes its items, plus a 25-pixel
-        ' gap.
+        ' Placed after ReportsList1 is filled and laid out (Mono sizes it only on layout), so its
+        ' width includes its items, plus a 25-pixel gap.
+        ReportsList1.PerformLayout()
         ReportsList2.Left = ReportsList1.Left + ReportsList1.Width + 25
         With ReportsList2.Items
             With .Add("LISTS")
@@ -86,6 +87,7 @@ Public Class WindowEducation
             .Add("RE Teachers Class Roster", Nothing, AddressOf Lists.Create)
         End With
 
+        ReportsList2.PerformLayout()
         ReportsList3.Left = ReportsList2.Left + ReportsList2.Width + 25
         With ReportsList3.Items
             With .Add("CLASS ATTENDANCE")
@@ -335,6 +337,8 @@ Public Class WindowEducation
                 If (SaveSchedule()) Then DisplayItem()
                 StatusBarManager.Clear()
             End If
+            ' A schedule left pending with other edits is shown as it now stands.
+            DisplaySchedule()
         End Using
     End Sub
 #End Region

@@ -58,8 +58,9 @@ Public Class WindowFinance
             .Add(Reports.DID_NOT_RENEW_GIVING, Nothing, AddressOf Reports.Create).Tag = Reports.Categories.GIVING
         End With
 
-        ' Placed after ReportsList1 is filled, so its width includes its items, plus a 25-pixel
-        ' gap.
+        ' Placed after ReportsList1 is filled and laid out (Mono sizes it only on layout), so its
+        ' width includes its items, plus a 25-pixel gap.
+        ReportsList1.PerformLayout()
         ReportsList2.Left = ReportsList1.Left + ReportsList1.Width + 25
         With ReportsList2.Items
             With .Add("TRANSACTIONS")
@@ -88,6 +89,7 @@ Public Class WindowFinance
             .Add(Reports.DEPOSITS_SUMMARY, Nothing, AddressOf Reports.Create).Tag = Reports.Categories.TRANSACTIONS
         End With
 
+        ReportsList2.PerformLayout()
         ReportsList3.Left = ReportsList2.Left + ReportsList2.Width + 25
         With ReportsList3.Items
             ' Statements.Create without a donor makes the statement for every donor.

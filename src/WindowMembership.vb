@@ -112,7 +112,9 @@ Public Class WindowMembership : Inherits Form
         End With
 
         ' ReportsList1 is filled first, because its width, and so this position, depends on its
-        ' items. ReportsList3 depends on ReportsList2 in the same way.
+        ' items. ReportsList3 depends on ReportsList2 in the same way. Mono sizes a list only on
+        ' layout.
+        ReportsList1.PerformLayout()
         ReportsList2.Left = ReportsList1.Left + ReportsList1.Width + 25
         With ReportsList2.Items
 
@@ -151,6 +153,7 @@ Public Class WindowMembership : Inherits Form
 
         End With
 
+        ReportsList2.PerformLayout()
         ReportsList3.Left = ReportsList2.Left + ReportsList2.Width + 25
         With ReportsList3.Items
 

@@ -340,7 +340,7 @@ Partial Public Class WindowRecords
     If NewRecord Then
       Select Case SelectedRecordType
         Case HOUSEHOLD
-          Databases.Households.Records.Remove(CurrentRecordID)
+          ' A new household is only added to Records when it is saved, so there is nothing to remove.
         Case ORGANIZATION
           Databases.Organizations.Records.Remove(CurrentRecordID)
       End Select
@@ -356,7 +356,7 @@ Partial Public Class WindowRecords
     Handles RemoveRecordButton.Click
 
     If CheckSave() Then
-      Dim CurID As String
+      Dim N As Integer
       Select Case SelectedRecordType
         Case RecordTypes.HOUSEHOLD
           With Databases.Households
@@ -364,9 +364,9 @@ Partial Public Class WindowRecords
             If MsgBox("Archive this household to the inactive database?",
                       MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2,
                       AHH.ToString()) = MsgBoxResult.Yes Then
-              ' The ID to show afterwards is read before removal, while GetIndex can still find
-              ' the current record.
-              CurID = .Record(min(.GetIndex(CurrentRecordID), .Count - 1)).RecordID
+              ' The position to show afterwards is taken before removal, while GetIndex can still
+              ' find the current record; the record at that position is read once it is gone.
+              N = min(.GetIndex(CurrentRecordID), .Count - 1)
               StatusBarManager.Updating()
               ' Only member households are asked for a reason. Other households are archived as
               ' "Inactive".
@@ -376,7 +376,7 @@ Partial Public Class WindowRecords
                 .RemoveHousehold(AHH, "Inactive", KeepInCC(AHH))
               End If
               StatusBarManager.Clear()
-              CurrentRecordID = CurID
+              CurrentRecordID = If(N > 0, .Record(N).RecordID, "")
               DisplayPage(-6)
             End If
           End With
@@ -386,12 +386,12 @@ Partial Public Class WindowRecords
             If MsgBox("Archive this organization to the inactive database?",
                       MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2,
                       AnOrg.ToString()) = MsgBoxResult.Yes Then
-              CurID = Databases.Organizations(min(.GetIndex(CurrentRecordID), .Count - 1)).RecordID
+              N = min(.GetIndex(CurrentRecordID), .Count - 1)
               StatusBarManager.Updating()
               AnOrg.Remove()
               StatusBarManager.Clear()
               .ResetAllOrganizations()
-              CurrentRecordID = CurID
+              CurrentRecordID = If(N > 0, Databases.Organizations(N).RecordID, "")
               DisplayPage(-6)
             End If
           End With
@@ -503,6 +503,8 @@ Partial Public Class WindowRecords
       With Databases.Households
         With .Record(CurrentRecordID)
           .HouseholdName = HouseholdName.SelectedItem.ToString
+          ' Re-sorting puts the primary member of that name first, so the saved lookup name starts with it.
+          Databases.Households.ReSortCongregants(Databases.Households.Record(CurrentRecordID))
           .Update()
         End With
         .ResetAllHouseholds()

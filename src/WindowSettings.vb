@@ -207,7 +207,7 @@ Public Class WindowSettings
         CCAPIKey.Text = ConstantContactCredentials.APIKey
         CCLastSync.Text = Formatted.AsDateTime(Databases.Settings.LastTimeConstantContactSyncCompleted)
         CCDefaultList.Enabled = ConstantContactInterface.Available
-        CCResync.Visible = False
+        CCResync.Visible = Enabled AndAlso ConstantContactInterface.Available
         CCUsername.Enabled = Enabled
         CCPassword.Enabled = Enabled
         CCAPIKey.Enabled = Enabled
@@ -397,8 +397,8 @@ Public Class WindowSettings
 
         StatusBarManager.Synchronizing()
 
-        ' A True result is reported to the user as a failed sync.
-        If Databases.DatabaseManager.CCSyncNow(FullReset) Then MsgBox("Sorry, unable to complete synchronization at this time", , "Constant Contact")
+        ' CCSyncNow returns True once the sync has run, and reports a failed sync itself.
+        Databases.DatabaseManager.CCSyncNow(FullReset)
 
         StatusBarManager.Clear()
 

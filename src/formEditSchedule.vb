@@ -226,6 +226,8 @@ Public Class formEditSchedule
             ' least one entry, or Item(-1) throws.
             LastDate.Value = Value.ToDate(.Item(.Count - 1).Display)
             IgnoreValueChanged = False
+            ' The first date shown is stored too, or an untouched one stays unset and reads as today.
+            editSchedule.StartDate = FirstDate.Value
             editSchedule.EndDate = LastDate.Value
         End With
     End Sub

@@ -58,6 +58,7 @@ Partial Class formRecordFields
         Me.BackColor = System.Drawing.Color.White
         Me.ClientSize = New System.Drawing.Size(484, 461)
         Me.Controls.Add(Me.RecordFields)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.SizableToolWindow
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "formRecordFields"

@@ -75,9 +75,9 @@ Public Class objAutomaticPayment
 #Region " Save "
 
   Protected Overrides Function SaveToEntry() As DatabaseEntryCollection
-    ' The ID is assigned before the base save so that it is included in the entry. With 12
-    ' records, a new payment gets "13".
-    If (Check.IsBlank(Me.ID)) Then Me.ID = CStr(Me.DBinstance.RecordsCount + 1)
+    ' The ID is assigned before the base save so that it is included in the entry. It is one more
+    ' than the highest stored ID (not the row count), so an ID freed by a removal is not repeated.
+    If (Check.IsBlank(Me.ID)) Then Me.ID = CStr(Me.DBinstance.Records().Select(Function(R) Value.ToInteger(R.Entry("id"))).DefaultIfEmpty().Max() + 1)
     Dim Entry As DatabaseEntryCollection = MyBase.SaveToEntry()
     With Entry
       .Add("startdate", Formatted.AsDateShort(Me.StartDate))

@@ -140,8 +140,8 @@ Public Class objSchedule
                     nextDate = GetNextDate(nextDate)
                     ' The test follows the advance, so the start date is always considered even if
                     ' it is after EndDate. Example: weekly from the 1st to the 20th gives the 1st,
-                    ' 8th and 15th.
-                    If (nextDate.Date > EndDate.Value.Date) Then Exit For
+                    ' 8th and 15th. Attendance holds MaximumAttendance dates, so the list stops there.
+                    If (nextDate.Date > EndDate.Value.Date) OrElse (origIndex >= Database_Households.MaximumAttendance - 1) Then Exit For
                 Next
 
                 'Truncate array to number loaded.

@@ -31,6 +31,8 @@ Public Module TestDatabase
     Public Sub Reset()
         If Databases.DatabaseManager IsNot Nothing Then Databases.DatabaseManager.Dispose()
         Databases.DatabaseManager = Nothing
+        ' The program fills this shared list once a process, at its only sign-in.
+        Database_Transactions.TransTypeNames.Clear()
         If Directory.Exists(DataFolder) Then Directory.Delete(DataFolder, True)
         CopyFolder(Path.Combine(Root, "database"), DataFolder)
         Directory.CreateDirectory(DocumentsFolder)
