@@ -278,7 +278,7 @@ Partial Public Class Reports
                 End If
                 Dim labels(Col11) As String, widths(Col11) As Single
                 Select Case RepType
-                    Case ReportTypes.PLEDGES, ReportTypes.BELOWMIN, ReportTypes.PLEDGEEXEMPT, ReportTypes.DIDNOTRENEW, ReportTypes.UNACKPLEDGES, ReportTypes.UNPAIDPLEDGES
+                    Case ReportTypes.PLEDGES, ReportTypes.BELOWMIN, ReportTypes.PLEDGEEXEMPT, ReportTypes.DIDNOTRENEW, ReportTypes.UNACKPLEDGES, ReportTypes.UNPAIDPLEDGES, ReportTypes.PAYMENTS, ReportTypes.NONCONTRIB
                         labels = {"", "Donor", "Fund", "Received", "Unpaid", "TOTAL"}
                         widths = {2.5F, 2.0F, 1.0F, 1.0F, 1.0F}
                     Case ReportTypes.CONTRIBS

@@ -366,6 +366,8 @@ Public Class Server
             .StatusCode = status
             .ContentType = contentType
             .ContentLength64 = body.Length
+            ' Each answer closes its connection, so no client reuses one that the listener has dropped.
+            .KeepAlive = False
             .OutputStream.Write(body, 0, body.Length)
             .Close()
         End With

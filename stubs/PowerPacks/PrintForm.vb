@@ -26,7 +26,9 @@ Namespace Microsoft.VisualBasic.PowerPacks.Printing
             Using Whole As New Bitmap(printForm.Width, printForm.Height)
                 printForm.DrawToBitmap(Whole, New Rectangle(0, 0, printForm.Width, printForm.Height))
                 Dim ClientOrigin As Point = printForm.PointToScreen(Point.Empty)
-                Dim Client As New Rectangle(ClientOrigin.X - printForm.Left, ClientOrigin.Y - printForm.Top, printForm.ClientSize.Width, printForm.ClientSize.Height)
+                ' An MDI child's Location is in its parent's client area, so both are taken on the screen.
+                Dim FormOrigin As Point = If(printForm.Parent Is Nothing, printForm.Location, printForm.Parent.PointToScreen(printForm.Location))
+                Dim Client As New Rectangle(ClientOrigin.X - FormOrigin.X, ClientOrigin.Y - FormOrigin.Y, printForm.ClientSize.Width, printForm.ClientSize.Height)
                 Client.Intersect(New Rectangle(Point.Empty, Whole.Size))
                 If Client.Width <= 0 OrElse Client.Height <= 0 Then Client = New Rectangle(Point.Empty, Whole.Size)
                 FormImage = Whole.Clone(Client, Whole.PixelFormat)

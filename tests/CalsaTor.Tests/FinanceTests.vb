@@ -125,17 +125,23 @@ Public Class FinanceTests
         Using driver As New DialogDriver
             Assert.True(TestDatabase.SignIn(driver), String.Join(" | ", driver.Messages))
             Dim shown = ViewedDocuments(driver)
+            ' The funds load (pumping messages) before the options dialog does, as once a window has shown them.
             Assert.Equal(2, Databases.Transactions.Funds.Count)
             driver.Answer(Of FormOptions)(Sub(f) f.ButtonPDF_OK.PerformClick())
             Using w As New WindowFinance
                 Choose(w, Reports.CONTRIBUTIONS_SUMMARY)
+                Choose(w, Reports.PAYMENTS_SUMMARY)
             End Using
-            Assert.Equal(1, shown.Count)
+            Assert.Equal(2, shown.Count)
             ' Tax-deductible funds only, as the dialog starts: the $30 to the Social Fund is left out.
             Assert.Contains("Smith,J (M); Smith,M (M) General Fund $100.00", shown(0))
             Assert.Contains("Jones,A (Y) General Fund $40.00", shown(0))
             Assert.Contains("Grand Total $140.00", shown(0))
             Assert.DoesNotContain("Social", shown(0))
+            ' Payments count every fund.
+            Assert.Contains("Donor Fund Received Unpaid TOTAL", shown(1))
+            Assert.Contains("Social Fund $30.00 $130.00", shown(1))
+            Assert.Contains("Grand Total $170.00", shown(1))
         End Using
     End Sub
 
@@ -145,7 +151,7 @@ Public Class FinanceTests
         Using driver As New DialogDriver
             Assert.True(TestDatabase.SignIn(driver), String.Join(" | ", driver.Messages))
             Dim shown = ViewedDocuments(driver)
-            Assert.Equal(3, Databases.Transactions.Records.Count - 1)
+            Assert.Equal(2, Databases.Transactions.Funds.Count)
             driver.Answer(Of FormOptions)(Sub(f) f.ButtonPDF_OK.PerformClick())
             driver.Answer(Of formSimpleSelectList)(Sub(f) f.ButtonOK.PerformClick())
             Using w As New WindowFinance

@@ -83,7 +83,7 @@ Public Class HouseholdTests
         Application.DoEvents()
     End Sub
 
-    ''' <summary>A click as the user makes it, for controls the test cannot press (tab strips, list boxes).</summary>
+    ''' <summary>A click as the user makes it, for controls the test cannot press (tab strips).</summary>
     Private Sub Click(c As Control)
         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
     End Sub

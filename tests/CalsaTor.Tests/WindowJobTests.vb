@@ -23,7 +23,7 @@ Public Class WindowJobTests
 
     ''' <summary>The Smiths: John (member, id 1), Mary (affiliation F, id 2) and their child Tim (id 3, grade 3).</summary>
     Private Sub SeedHousehold()
-        Seed("RECORDS", "Households", "recordid=Smith-J", "lookupname=Smith, John")
+        Seed("RECORDS", "Households", "recordid=Smith-J", "lookupname=Smith John")
         Seed("RECORDS", "Individuals", "recordid=Smith-J", "id=1", "firstname=John", "lastname=Smith", "affiliationtype=M", "primary=Y", "interests=1")
         Seed("RECORDS", "Individuals", "recordid=Smith-J", "id=2", "firstname=Mary", "lastname=Smith", "affiliationtype=F")
         Seed("RECORDS", "Individuals", "recordid=Smith-J", "id=3", "firstname=Tim", "lastname=Smith", "affiliationtype=C", "grade=3")
@@ -66,9 +66,19 @@ Public Class WindowJobTests
                                End Sub)
     End Sub
 
-    ''' <summary>Runs the steps on the dialog once it shows, from its own message loop (so nested dialogs get answered).</summary>
+    ''' <summary>
+    ''' Runs the steps on the dialog once it shows, from its own message loop (so nested dialogs get answered); an error
+    ''' closes the dialog and is recorded with the messages.
+    ''' </summary>
     Private Sub OnDialog(Of T As Form)(driver As DialogDriver, steps As Action(Of T))
-        driver.Answer(Of T)(Sub(f) f.BeginInvoke(Sub() steps(f)))
+        driver.Answer(Of T)(Sub(f) f.BeginInvoke(Sub()
+                                                      Try
+                                                          steps(f)
+                                                      Catch ex As Exception
+                                                          driver.Messages.Add(ex.ToString())
+                                                          f.DialogResult = DialogResult.Cancel
+                                                      End Try
+                                                  End Sub))
     End Sub
 
     ' F8
@@ -287,6 +297,7 @@ Public Class WindowJobTests
                                                        f.DoneButton.PerformClick()
                                                    End Sub)
             Click(w.EditScheduleButton)
+            Assert.Empty(driver.Messages)
             Assert.Equal({"3"}, Column("RECORDS", "Classes", "frequency"))
             Assert.Equal({Formatted.AsDateShort(Now.Date)}, Column("RECORDS", "Classes", "startdate"))
             Assert.Equal({Formatted.AsDateShort(Now.Date.AddDays(51 * 7))}, Column("RECORDS", "Classes", "enddate"))
