@@ -51,6 +51,7 @@ Partial Class FormCancel
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.White
         Me.CancelButton = Me.ButtonCancel
+        Me.Text = "FormCancel"
         Me.ClientSize = New System.Drawing.Size(260, 76)
         Me.ControlBox = False
         Me.Controls.Add(Me.ButtonCancel)
@@ -62,7 +63,6 @@ Partial Class FormCancel
         Me.ShowInTaskbar = False
         Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Hide
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "FormCancel"
         Me.TopMost = True
         Me.ResumeLayout(False)
 

@@ -77,6 +77,7 @@ Partial Class FormMove
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.White
         Me.CancelButton = Me.ButtonCancel
+        Me.Text = "Move"
         Me.ClientSize = New System.Drawing.Size(230, 133)
         Me.ControlBox = False
         Me.Controls.Add(Me.ButtonCancel)
@@ -90,7 +91,6 @@ Partial Class FormMove
         Me.ShowInTaskbar = False
         Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Hide
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "Move"
         Me.ResumeLayout(False)
 
     End Sub

@@ -98,6 +98,7 @@ Partial Class FormPassword
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.White
         Me.CancelButton = Me.ButtonCancel
+        Me.Text = "Change Password"
         Me.ClientSize = New System.Drawing.Size(247, 146)
         Me.ControlBox = False
         Me.Controls.Add(Me.ButtonCancel)
@@ -113,7 +114,6 @@ Partial Class FormPassword
         Me.ShowInTaskbar = False
         Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Hide
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "Change Password"
         Me.TopMost = True
         Me.ResumeLayout(False)
         Me.PerformLayout()

@@ -65,6 +65,7 @@ Partial Class FormSelectArchive
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.White
+        Me.Text = "Archives"
         Me.ClientSize = New System.Drawing.Size(230, 76)
         Me.ControlBox = False
         Me.Controls.Add(Me.IndividualsButton)
@@ -77,7 +78,6 @@ Partial Class FormSelectArchive
         Me.ShowInTaskbar = False
         Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Hide
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "Archives"
         Me.ResumeLayout(False)
 
     End Sub

@@ -65,6 +65,7 @@ Partial Class formNote
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.White
         Me.CancelButton = Me.ButtonCancel
+        Me.Text = "Note"
         Me.ClientSize = New System.Drawing.Size(432, 223)
         Me.ControlBox = False
         Me.Controls.Add(Me.ButtonCancel)
@@ -77,7 +78,6 @@ Partial Class formNote
         Me.ShowInTaskbar = False
         Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Hide
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "Note"
         Me.TopMost = True
         Me.ResumeLayout(False)
         Me.PerformLayout()

@@ -42,6 +42,7 @@ Partial Class formPleaseWait
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.White
+        Me.Text = "Please wait"
         Me.ClientSize = New System.Drawing.Size(234, 61)
         Me.ControlBox = False
         Me.Controls.Add(Me.WaitLabel)
@@ -52,7 +53,6 @@ Partial Class formPleaseWait
         Me.ShowInTaskbar = False
         Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Hide
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "Please wait"
         Me.TopMost = True
         Me.ResumeLayout(False)
 

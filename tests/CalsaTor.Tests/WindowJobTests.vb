@@ -1,7 +1,8 @@
 Imports System.Reflection
 
-' F8-F11 groups and the Membership edit lists, G6-G10 classes, H2-H4 volunteering, I1-I11 settings: each job through
-' its window's own handlers, the window created as WindowMain creates it, its dialogs answered by the DialogDriver.
+' F8-F11 groups and the Membership edit lists, G6-G10 classes, H2-H4 volunteering, I1, I3, I6, I7, I11 settings: each
+' job through its window's own handlers, the window created as WindowMain creates it, its dialogs answered by the
+' DialogDriver.
 Public Class WindowJobTests
 
     ''' <summary>Signs in on a fresh copy of the empty database, after the seed rows were added.</summary>
