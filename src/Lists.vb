@@ -1187,7 +1187,9 @@ Public Class Lists
                         rowBlank(0) = "PB"
                         arrContacts.Add(rowBlank)
                     End If
-                    arrContacts.Add({Item.Name})
+                    ' Item is late bound, so a bare {Item.Name} would be an Object array, which the
+                    ' output loop cannot read as a String row.
+                    arrContacts.Add(New String() {Item.Name})
 
                     'get existing row count
                     'Collect member info

@@ -1,12 +1,15 @@
 Imports System.IO
 
-' F2/F4/F7/D9: the documents, each through the program's own entry point below its dialogs, read back from the
-' PDF the viewer shows.
+' F2/F4/F6/F7/D9: the documents, each through the program's own entry point below its dialogs, read back from the
+' PDF the viewer shows; A4: the user guide.
 Public Class DocumentTests
 
     Private Shared ReadOnly Today As String = Format(Now, "M/d/yyyy")
 
-    ''' <summary>Two households (three members, one child), a tax-deductible fund and two gifts from the Smiths.</summary>
+    ''' <summary>
+    ''' Two households (three members, one child), a choir led by John Smith with Ann Jones in it, a tax-deductible
+    ''' fund and two gifts from the Smiths.
+    ''' </summary>
     Private Sub Seed()
         TestDatabase.Reset()
         ' The program signs in once a process; a second Initialize would add the Shared transaction types again.
@@ -25,6 +28,10 @@ Public Class DocumentTests
                 "affiliationtype=C", "birthdate=5/1/2015"),
             Row("RECORDS", "Individuals", "status=A", "recordid=Jones-F1", "id=4", "firstname=Ann", "lastname=Jones",
                 "affiliationtype=M", "affiliationyear=2023", "primary=Y"))
+        TestDatabase.AddRows("RECORDS", "Groups", Row("RECORDS", "Groups", "status=A", "id=1", "name=Choir", "order=1"))
+        TestDatabase.AddRows("RECORDS", "Assignments",
+            Row("RECORDS", "Assignments", "status=A", "personid=1", "activityid=1", "type=2", "startdate=" & Today),
+            Row("RECORDS", "Assignments", "status=A", "personid=4", "activityid=1", "type=1", "startdate=" & Today))
         ' The last fund code and transaction id given out (Settings C6, C7).
         SetSetting(6, 3, "1")
         SetSetting(7, 3, "2")
@@ -120,6 +127,22 @@ Public Class DocumentTests
             Dim csv = File.ReadAllText(Path.Combine(TestDatabase.DocumentsFolder, "Lists", Lists.ALL_HOUSEHOLDS & " " & Format(Now, "MMM-dd-yyyy") & ".csv"))
             Assert.Contains("""Ann Jones (M2023)"","""",""M-HH"",""9 Oak Ave"",""Shelbyville"",""MA"",""01102""", csv)
             Assert.Empty(driver.Messages)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GroupListUnderGroupHeadings()
+        Seed()
+        Using driver As New DialogDriver
+            Assert.True(TestDatabase.SignIn(driver), String.Join(" | ", driver.Messages))
+            Dim shown = ViewedDocuments(driver)
+            driver.Answer(Of FormSelectList)(Sub(f)
+                                                 f.SelectList.SetItemChecked(0, True)
+                                                 f.ButtonPDF_OK.PerformClick()
+                                             End Sub)
+            Lists.Create(New ToolStripMenuItem(Lists.CONGREGANT_GROUPS), EventArgs.Empty)
+            Assert.Equal(1, shown.Count)
+            Assert.Contains("Choir Ann Jones M2023 9 Oak Ave Shelbyville MA 01102 John Smith* M2020 12 Elm St", shown(0))
         End Using
     End Sub
 
