@@ -170,6 +170,7 @@ Partial Class FormAutoPaySettings
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.White
+        Me.Text = "FormAutoPaySettings"
         Me.ClientSize = New System.Drawing.Size(234, 210)
         Me.ControlBox = False
         Me.Controls.Add(Me.Label3)
@@ -188,7 +189,6 @@ Partial Class FormAutoPaySettings
         Me.ShowInTaskbar = False
         Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Hide
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "FormAutoPaySettings"
         Me.ToolStrip2.ResumeLayout(False)
         Me.ToolStrip2.PerformLayout()
         Me.ResumeLayout(False)

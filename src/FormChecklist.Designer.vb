@@ -156,6 +156,7 @@ Partial Class FormChecklist
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.White
+        Me.Text = "Checklist"
         Me.ClientSize = New System.Drawing.Size(352, 376)
         Me.ControlBox = False
         Me.Controls.Add(Me.CheckList2Label)
@@ -172,7 +173,6 @@ Partial Class FormChecklist
         Me.ShowInTaskbar = False
         Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Hide
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "Checklist"
         Me.ToolStrip1.ResumeLayout(False)
         Me.ToolStrip1.PerformLayout()
         Me.ResumeLayout(False)

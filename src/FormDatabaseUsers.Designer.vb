@@ -461,6 +461,7 @@ Partial Class FormDatabaseUsers
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.AutoSize = True
         Me.BackColor = System.Drawing.Color.White
+        Me.Text = "FormDatabaseUsers"
         Me.ClientSize = New System.Drawing.Size(405, 416)
         Me.ControlBox = False
         Me.Controls.Add(Me.DatabaseUsersList)
@@ -474,7 +475,6 @@ Partial Class FormDatabaseUsers
         Me.ShowInTaskbar = False
         Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Hide
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "FormDatabaseUsers"
         Me.ControlMenu.ResumeLayout(False)
         Me.ControlMenu.PerformLayout()
         Me.LimitedAccessFrame.ResumeLayout(False)

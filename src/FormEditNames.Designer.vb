@@ -171,6 +171,7 @@ Partial Class FormEditNames
     Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
     Me.BackColor = System.Drawing.Color.White
     Me.CausesValidation = False
+    Me.Text = "FormEditNames"
     Me.ClientSize = New System.Drawing.Size(451, 365)
     Me.ControlBox = False
     Me.Controls.Add(Me.EditScheduleButton)
@@ -189,7 +190,6 @@ Partial Class FormEditNames
     Me.ShowInTaskbar = False
     Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Hide
     Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-    Me.Text = "FormEditNames"
     Me.ToolStrip2.ResumeLayout(False)
     Me.ToolStrip2.PerformLayout()
     Me.ResumeLayout(False)

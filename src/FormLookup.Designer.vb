@@ -171,6 +171,7 @@ Partial Class FormLookup
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.White
         Me.CancelButton = Me.Cancel_Button
+        Me.Text = "FormLookup"
         Me.ClientSize = New System.Drawing.Size(314, 378)
         Me.ControlBox = False
         Me.Controls.Add(Me.RestoreButton)
@@ -187,7 +188,6 @@ Partial Class FormLookup
         Me.ShowInTaskbar = False
         Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Hide
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "FormLookup"
         Me.LookupPopupMenu.ResumeLayout(False)
         Me.ResumeLayout(False)
         Me.PerformLayout()

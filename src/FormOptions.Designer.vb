@@ -338,6 +338,7 @@ Partial Class FormOptions
         Me.AutoSize = True
         Me.BackColor = System.Drawing.Color.White
         Me.CancelButton = Me.ButtonCancel
+        Me.Text = "FormOptions"
         Me.ClientSize = New System.Drawing.Size(309, 509)
         Me.ControlBox = False
         Me.Controls.Add(Me.ButtonsPanel)
@@ -349,7 +350,6 @@ Partial Class FormOptions
         Me.Name = "FormOptions"
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "FormOptions"
         Me.DatesPanel.ResumeLayout(False)
         Me.DatesPanel.PerformLayout()
         Me.TransactionOptions.ResumeLayout(False)

@@ -201,6 +201,7 @@ Partial Class FormSelectList
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.White
+        Me.Text = "SelectList"
         Me.ClientSize = New System.Drawing.Size(300, 363)
         Me.ControlBox = False
         Me.Controls.Add(Me.SelectCategoryList)
@@ -215,7 +216,6 @@ Partial Class FormSelectList
         Me.ShowInTaskbar = False
         Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Hide
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "SelectList"
         Me.SelectPanel.ResumeLayout(False)
         Me.SelectPanel.PerformLayout()
         Me.ButtonsPanel.ResumeLayout(False)

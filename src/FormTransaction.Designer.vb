@@ -594,6 +594,7 @@ Partial Class FormTransaction
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.AutoSize = True
         Me.BackColor = System.Drawing.Color.White
+        Me.Text = "FormTransaction"
         Me.ClientSize = New System.Drawing.Size(349, 401)
         Me.ControlBox = False
         Me.Controls.Add(Me.ToolStrip2)
@@ -618,7 +619,6 @@ Partial Class FormTransaction
         Me.ShowInTaskbar = False
         Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Hide
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "FormTransaction"
         Me.AutoPayTabBar.ResumeLayout(False)
         Me.CheckFrame.ResumeLayout(False)
         Me.CheckFrame.PerformLayout()

@@ -241,6 +241,7 @@ Partial Class formEditSchedule
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.White
+        Me.Text = "FormEditSchedule"
         Me.ClientSize = New System.Drawing.Size(218, 468)
         Me.ControlBox = False
         Me.Controls.Add(Me.DatesPanel)
@@ -257,7 +258,6 @@ Partial Class formEditSchedule
         Me.ShowInTaskbar = False
         Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Hide
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "FormEditSchedule"
         Me.ToolStrip2.ResumeLayout(False)
         Me.ToolStrip2.PerformLayout()
         CType(Me.Sessions, System.ComponentModel.ISupportInitialize).EndInit()

@@ -78,6 +78,7 @@ Partial Class formSimpleSelectList
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.White
+        Me.Text = "SimpleChecklist"
         Me.ClientSize = New System.Drawing.Size(194, 286)
         Me.ControlBox = False
         Me.Controls.Add(Me.SelectList)
@@ -91,7 +92,6 @@ Partial Class formSimpleSelectList
         Me.ShowInTaskbar = False
         Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Hide
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "SimpleChecklist"
         Me.ResumeLayout(False)
 
     End Sub
