@@ -36,11 +36,6 @@ Public Class DialogAndRuleTests
         Return String.Join(",", TestDatabase.Sheet("RECORDS", title)(0).Select(Function(h) If(values.ContainsKey(h), """" & values(h) & """", "")))
     End Function
 
-    Private Shared Function Rows(spreadsheet As String, title As String) As List(Of Dictionary(Of String, String))
-        Dim sheet = TestDatabase.Sheet(spreadsheet, title)
-        Return sheet.Skip(1).Select(Function(r) sheet(0).Select(Function(h, i) New With {h, .v = r(i)}).ToDictionary(Function(c) c.h, Function(c) c.v)).ToList()
-    End Function
-
     ''' <summary>Shows the main window; its Shown handler opens the Records window as the first MDI child.</summary>
     Private Shared Function OpenRecords(main As WindowMain) As WindowRecords
         main.Show()
@@ -102,7 +97,6 @@ Public Class DialogAndRuleTests
             Assert.Equal({"Smith-A", "C", "2019", "2020", "", "2022"},
                          {tommy("recordid"), tommy("affiliationtype"), tommy("owlyear1"), tommy("owlyear2"), tommy("owlyear3"), tommy("owlyear4")})
 
-            Database_Transactions.TransTypeNames.Clear()
             Assert.True(TestDatabase.SignIn(driver, password:="secret1"), String.Join(" | ", driver.Messages))
             Dim child As objIndividual = Databases.Households.Record("Smith-A").Children.Cast(Of objIndividual)().Single()
             Assert.Equal({"2019", "2020", "", "2022"}, {child.Year1Code, child.Year2Code, child.Year3Code, child.Year4Code})
@@ -217,7 +211,6 @@ Public Class DialogAndRuleTests
         Assert.Equal(Encryption.EncryptPassword("newpass2", "admin"), admin("password"))
         Assert.Equal("", admin("reset"))
 
-        Database_Transactions.TransTypeNames.Clear()
         Using driver As New DialogDriver
             Assert.True(TestDatabase.SignIn(driver, password:="newpass2"), String.Join(" | ", driver.Messages))
             Assert.Empty(driver.Messages)

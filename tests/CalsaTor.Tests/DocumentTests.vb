@@ -12,8 +12,6 @@ Public Class DocumentTests
     ''' </summary>
     Private Sub Seed()
         TestDatabase.Reset()
-        ' The program signs in once a process; a second Initialize would add the Shared transaction types again.
-        Database_Transactions.TransTypeNames.Clear()
         TestDatabase.AddRows("RECORDS", "Households",
             Row("RECORDS", "Households", "status=A", "recordid=Smith-F1", "contribslink=2", "address=12 Elm St", "city=Springfield",
                 "state=MA", "zip=01101", "lookupname=Smith John and Mary"),
@@ -41,21 +39,6 @@ Public Class DocumentTests
             Row("TRANSACTIONS1", "Sheet 1", "id=2", "recordid=Smith-F1", "type=1", "fund1=1", "amount1=25.5", "date=" & Today, "nextlink=1"))
     End Sub
 
-    ''' <summary>A sheet row in its header order from name=value cells.</summary>
-    Private Function Row(spreadsheet As String, title As String, ParamArray cells As String()) As String
-        Dim values = cells.ToDictionary(Function(c) c.Split("="c)(0), Function(c) c.Substring(c.IndexOf("="c) + 1))
-        Return String.Join(",", TestDatabase.Sheet(spreadsheet, title)(0).Select(Function(h) If(values.ContainsKey(h), values(h), "")))
-    End Function
-
-    Private Sub SetSetting(row As Integer, column As Integer, value As String)
-        Dim fileName = Path.Combine(TestDatabase.DataFolder, CalsaTor.My.Resources.DatabaseName & "-SETTINGS", "Settings.csv")
-        Dim lines = File.ReadAllLines(fileName)
-        Dim cells = lines(row - 1).Split(","c)
-        cells(column - 1) = value
-        lines(row - 1) = String.Join(",", cells)
-        File.WriteAllLines(fileName, lines)
-    End Sub
-
     Private ViewedFile As String
 
     ''' <summary>
@@ -66,7 +49,7 @@ Public Class DocumentTests
         Dim shown As New List(Of String)
         driver.Answer(Of FormPDFviewer)(Sub(f)
                                             ViewedFile = CStr(GetType(FormPDFviewer).GetField("DocumentFileName", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))
-                                            shown.Add(Words(ViewedFile))
+                                            shown.Add(PdfWords(ViewedFile))
                                             If saveAs IsNot Nothing Then
                                                 AcceptFileDialog(saveAs)
                                                 f.SaveAsButton.PerformClick()
@@ -74,12 +57,6 @@ Public Class DocumentTests
                                             f.Close()
                                         End Sub)
         Return shown
-    End Function
-
-    Private Function Words(pdfFile As String) As String
-        Using document = UglyToad.PdfPig.PdfDocument.Open(pdfFile)
-            Return String.Join(" ", document.GetPages().SelectMany(Function(p) p.GetWords()).Select(Function(w) w.Text))
-        End Using
     End Function
 
     ''' <summary>Saves from the next file dialog (Mono's own form), as saveAs when given, else under the name it offers.</summary>
@@ -119,7 +96,7 @@ Public Class DocumentTests
             Dim saved = Path.Combine(TestDatabase.WorkFolder, "households.pdf")
             shown = ViewedDocuments(driver, saved)
             Lists.Create(New ToolStripMenuItem(Lists.ALL_HOUSEHOLDS), EventArgs.Empty)
-            Assert.Equal(shown(0), Words(saved))
+            Assert.Equal(shown(0), PdfWords(saved))
 
             driver.Answer(Of FormSelectList)(Sub(f) f.ButtonCSV.PerformClick())
             AcceptFileDialog()

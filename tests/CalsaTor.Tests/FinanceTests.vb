@@ -47,34 +47,6 @@ Public Class FinanceTests
             Row("TRANSACTIONS1", "Sheet 1", "id=3", "recordid=Smith-F1", "type=1", "fund1=2", "amount1=30", "date=" & Today, "nextlink=1"))
     End Sub
 
-    ''' <summary>A sheet row in its header order from name=value cells.</summary>
-    Private Function Row(spreadsheet As String, title As String, ParamArray cells As String()) As String
-        Dim values = cells.ToDictionary(Function(c) c.Split("="c)(0), Function(c) c.Substring(c.IndexOf("="c) + 1))
-        Return String.Join(",", TestDatabase.Sheet(spreadsheet, title)(0).Select(Function(h) If(values.ContainsKey(h), values(h), "")))
-    End Function
-
-    Private Sub SetSetting(row As Integer, column As Integer, value As String)
-        Dim fileName = Path.Combine(TestDatabase.DataFolder, CalsaTor.My.Resources.DatabaseName & "-SETTINGS", "Settings.csv")
-        Dim lines = File.ReadAllLines(fileName)
-        Dim cells = lines(row - 1).Split(","c)
-        cells(column - 1) = value
-        lines(row - 1) = String.Join(",", cells)
-        File.WriteAllLines(fileName, lines)
-    End Sub
-
-    ''' <summary>Answers the PDF viewer: the words of the file it shows, then closes it.</summary>
-    Private Function ViewedDocuments(driver As DialogDriver) As List(Of String)
-        Dim shown As New List(Of String)
-        driver.Answer(Of FormPDFviewer)(Sub(f)
-                                            Dim fileName = CStr(GetType(FormPDFviewer).GetField("DocumentFileName", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))
-                                            Using document = UglyToad.PdfPig.PdfDocument.Open(fileName)
-                                                shown.Add(String.Join(" ", document.GetPages().SelectMany(Function(p) p.GetWords()).Select(Function(w) w.Text)))
-                                            End Using
-                                            f.Close()
-                                        End Sub)
-        Return shown
-    End Function
-
     ''' <summary>Clicks the window's entry with this text, in whichever of its lists holds it.</summary>
     Private Sub Choose(window As WindowFinance, text As String)
         Dim lists = {window.ReportsList1, window.ReportsList2, window.ReportsList3, window.AdminList}

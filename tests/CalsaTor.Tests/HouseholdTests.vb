@@ -10,8 +10,6 @@ Public Class HouseholdTests
 
     ''' <summary>Signs in on a fresh copy of the empty database, after the seed rows were added.</summary>
     Private Sub SignIn(driver As DialogDriver)
-        ' The program signs in once a process; a second Initialize would add the Shared transaction types again.
-        Database_Transactions.TransTypeNames.Clear()
         Assert.True(TestDatabase.SignIn(driver), String.Join(" | ", driver.Messages))
     End Sub
 
@@ -23,16 +21,6 @@ Public Class HouseholdTests
             values(headers.IndexOf(pair.Split("="c)(0))) = """" & pair.Substring(pair.IndexOf("="c) + 1) & """"
         Next
         TestDatabase.AddRows(spreadsheet, title, String.Join(",", values))
-    End Sub
-
-    ''' <summary>Settings cell (row, column), e.g. C5 the last individual id given out.</summary>
-    Private Sub SetSetting(row As Integer, column As Integer, value As String)
-        Dim fileName = Path.Combine(TestDatabase.DataFolder, CalsaTor.My.Resources.DatabaseName & "-SETTINGS", "Settings.csv")
-        Dim lines = File.ReadAllLines(fileName)
-        Dim cells = lines(row - 1).Split(","c)
-        cells(column - 1) = value
-        lines(row - 1) = String.Join(",", cells)
-        File.WriteAllLines(fileName, lines)
     End Sub
 
     ''' <summary>
@@ -56,12 +44,6 @@ Public Class HouseholdTests
         SetSetting(5, 3, "4")
         SetSetting(6, 3, "2")
     End Sub
-
-    ''' <summary>Rows of a sheet as the server keeps them, each keyed by its headers.</summary>
-    Private Function Rows(spreadsheet As String, title As String) As List(Of Dictionary(Of String, String))
-        Dim sheet = TestDatabase.Sheet(spreadsheet, title)
-        Return sheet.Skip(1).Select(Function(r) sheet(0).Select(Function(h, i) New With {h, .v = r(i)}).ToDictionary(Function(c) c.h, Function(c) c.v)).ToList()
-    End Function
 
     Private Function Person(firstName As String) As Dictionary(Of String, String)
         Return Rows("RECORDS", "Individuals").Single(Function(r) r("firstname") = firstName)

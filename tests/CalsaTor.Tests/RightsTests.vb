@@ -4,8 +4,6 @@ Public Class RightsTests
 
     ''' <summary>Signs in as the user and gives the UserAccess numbers that hold, e.g. "1,2,3".</summary>
     Private Function RightsOf(user As String) As String
-        ' The program signs in once a process; a second Initialize would add the Shared transaction types again.
-        Database_Transactions.TransTypeNames.Clear()
         Using driver As New DialogDriver
             Assert.True(TestDatabase.SignIn(driver, user, "pw"), String.Join(" | ", driver.Messages))
         End Using

@@ -31,8 +31,6 @@ Public Module TestDatabase
     Public Sub Reset()
         If Databases.DatabaseManager IsNot Nothing Then Databases.DatabaseManager.Dispose()
         Databases.DatabaseManager = Nothing
-        ' The program fills this shared list once a process, at its only sign-in.
-        Database_Transactions.TransTypeNames.Clear()
         If Directory.Exists(DataFolder) Then Directory.Delete(DataFolder, True)
         CopyFolder(Path.Combine(Root, "database"), DataFolder)
         Directory.CreateDirectory(DocumentsFolder)
@@ -82,6 +80,8 @@ Public Module TestDatabase
                                            f.DialogResult = DialogResult.OK
                                        End Sub)
         If Databases.DatabaseManager IsNot Nothing Then Databases.DatabaseManager.Dispose()
+        ' The program fills this shared list once a process, at its only sign-in.
+        Database_Transactions.TransTypeNames.Clear()
         Databases.DatabaseManager = New Database_MANAGER
         Return Databases.DatabaseManager.Initialize()
     End Function
@@ -89,6 +89,45 @@ Public Module TestDatabase
     ''' <summary>Rows of a sheet as the server keeps them (header first).</summary>
     Public Function Sheet(spreadsheet As String, title As String) As List(Of List(Of String))
         Return GoogleServer.Server.ReadSheet(Path.Combine(DataFolder, CalsaTor.My.Resources.DatabaseName & "-" & spreadsheet, title & ".csv"))
+    End Function
+
+    ''' <summary>Rows of a sheet as header-to-value dictionaries.</summary>
+    Public Function Rows(spreadsheet As String, title As String) As List(Of Dictionary(Of String, String))
+        Dim cells = Sheet(spreadsheet, title)
+        Return cells.Skip(1).Select(Function(r) cells(0).Select(Function(h, i) New With {h, .v = r(i)}).ToDictionary(Function(c) c.h, Function(c) c.v)).ToList()
+    End Function
+
+    ''' <summary>A sheet row in its header order from name=value cells.</summary>
+    Public Function Row(spreadsheet As String, title As String, ParamArray cells As String()) As String
+        Dim values = cells.ToDictionary(Function(c) c.Split("="c)(0), Function(c) c.Substring(c.IndexOf("="c) + 1))
+        Return String.Join(",", Sheet(spreadsheet, title)(0).Select(Function(h) If(values.ContainsKey(h), values(h), "")))
+    End Function
+
+    ''' <summary>Settings cell (row, column), e.g. C5 the last individual id given out.</summary>
+    Public Sub SetSetting(row As Integer, column As Integer, value As String)
+        Dim fileName = Path.Combine(DataFolder, CalsaTor.My.Resources.DatabaseName & "-SETTINGS", "Settings.csv")
+        Dim lines = File.ReadAllLines(fileName)
+        Dim cells = lines(row - 1).Split(","c)
+        cells(column - 1) = value
+        lines(row - 1) = String.Join(",", cells)
+        File.WriteAllLines(fileName, lines)
+    End Sub
+
+    ''' <summary>The words of a PDF file, in page order.</summary>
+    Public Function PdfWords(pdfFile As String) As String
+        Using document = UglyToad.PdfPig.PdfDocument.Open(pdfFile)
+            Return String.Join(" ", document.GetPages().SelectMany(Function(p) p.GetWords()).Select(Function(w) w.Text))
+        End Using
+    End Function
+
+    ''' <summary>Answers the PDF viewer: the words of the file it shows, then closes it.</summary>
+    Public Function ViewedDocuments(driver As DialogDriver) As List(Of String)
+        Dim shown As New List(Of String)
+        driver.Answer(Of FormPDFviewer)(Sub(f)
+                                            shown.Add(PdfWords(CStr(GetType(FormPDFviewer).GetField("DocumentFileName", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))))
+                                            f.Close()
+                                        End Sub)
+        Return shown
     End Function
 
     ''' <summary>Appends rows to a sheet, for a test's starting data.</summary>

@@ -7,8 +7,6 @@ Public Class WindowJobTests
 
     ''' <summary>Signs in on a fresh copy of the empty database, after the seed rows were added.</summary>
     Private Sub SignIn(driver As DialogDriver)
-        ' The program signs in once a process; a second Initialize would add the Shared transaction types again.
-        Database_Transactions.TransTypeNames.Clear()
         Assert.True(TestDatabase.SignIn(driver), String.Join(" | ", driver.Messages))
     End Sub
 
