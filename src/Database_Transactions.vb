@@ -217,13 +217,25 @@ Public Class Database_Transactions : Implements IDisposable
 
     ''' <summary>
     ''' Moves every transaction and automatic payment from OrigDonor to NewDonor and joins
-    ''' OrigDonor's chain onto NewDonor's. The transactions are rewritten before the chain is
-    ''' joined.
+    ''' OrigDonor's chain onto NewDonor's. NewDonor's tail is found before the transactions are
+    ''' rewritten, since OrigDonor's own tail is among NewDonor's records afterwards.
     ''' </summary>
     Public Sub ReassignTransactions(OrigDonor As objDonorEntity, NewDonor As objDonorEntity)
         Dim TT As objTransaction
         Dim TA As objTransaction
+        Dim NewTail As objTransaction = Nothing
         Dim AutoPay As objAutomaticPayment
+
+        If NewDonor.HasTransactions Then
+            For Each TA In DonorRecords(NewDonor, Nothing)
+                ' The record with NextLink 0 is the tail of the chain, so OrigDonor's chain is
+                ' hung after it.
+                If TA.NextLink = 0 Then
+                    NewTail = TA
+                    Exit For
+                End If
+            Next
+        End If
 
         For Each TT In DonorRecords(OrigDonor, Nothing, True)
             With TT
@@ -234,17 +246,10 @@ Public Class Database_Transactions : Implements IDisposable
         Next
 
         If NewDonor.HasTransactions Then
-            For Each TA In DonorRecords(NewDonor, Nothing)
-                With TA
-                    ' The record with NextLink 0 is the tail of the chain, so OrigDonor's chain is
-                    ' hung after it.
-                    If .NextLink = 0 Then
-                        .NextLink = OrigDonor.ContribsLink
-                        .Update()
-                        Exit For
-                    End If
-                End With
-            Next
+            If NewTail IsNot Nothing Then
+                NewTail.NextLink = OrigDonor.ContribsLink
+                NewTail.Update()
+            End If
         Else
             With NewDonor
                 ' NewDonor has no chain of its own, so it takes over OrigDonor's head.

@@ -243,8 +243,9 @@ Public Class FormChecklist
                                     .SetItemChecked(.Items.Count - 1, IsInAssn1)
                                 End With
                                 With CheckList2
-                                    ' A blank row keeps CheckList2 aligned with CheckList1.
-                                    .Items.Add("")
+                                    ' A blank row keeps CheckList2 aligned with CheckList1. Each row holds its own
+                                    ' count of spaces, because Mono's CheckedListBox ticks equal items together.
+                                    .Items.Add(Space(.Items.Count))
                                     .SetItemChecked(.Items.Count - 1, IsInAssn2)
                                 End With
                             End If
@@ -282,7 +283,7 @@ Public Class FormChecklist
                                     .SetItemChecked(.Items.Count - 1, IsInAssn1)
                                 End With
                                 With CheckList2
-                                    .Items.Add("")
+                                    .Items.Add(Space(.Items.Count))
                                     .SetItemChecked(.Items.Count - 1, IsInAssn2)
                                 End With
                             End If
@@ -381,7 +382,7 @@ Public Class FormChecklist
     ''' <summary>
     ''' Compares each row's checked state with DataColl. Previously assigned rows that are now
     ''' unchecked are ended, and newly checked rows are added. It walks CheckList1.Items because
-    ''' CheckList2 rows are blank strings; index i selects the same row in Checklist.
+    ''' CheckList2 rows are blank (space) strings; index i selects the same row in Checklist.
     ''' </summary>
     Private Sub UpdateAssignments(ByVal Checklist As MyCheckedListBox, ByVal DataColl As Collection, ByVal AssignmentType As AssignmentTypes, ByRef AskedToSaveHistory As Boolean, ByRef SaveHistory As Boolean)
         Dim i As Integer = 0

@@ -172,6 +172,9 @@ Public Class FormTransaction
         ' With no active payment and no index given, InitialIndex stays -1 and the first tab is
         ' chosen. Example: Expired, Active, NEW with no argument selects index 1.
         AutoPayTabBar.SelectedIndex = CInt(IIf(InitialIndex > 0, InitialIndex, 0))
+        ' Under Mono a TabControl without a window handle yet raises no SelectedIndexChanged, so
+        ' the chosen tab is loaded here then.
+        If Not AutoPayTabBar.IsHandleCreated Then AutoPayTabBar_SelectedIndexChanged(AutoPayTabBar, EventArgs.Empty)
     End Sub
 
     ''' <summary>

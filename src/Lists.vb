@@ -782,13 +782,20 @@ Public Class Lists
                 bShowTotal = False
 
                 ' The dimensions run 0 to Count, 0 to 52 and 0 to 3. Classes are counted from 1,
-                ' and schedule week w is stored at index w + 1, so DatesList can have at most 52
-                ' entries.
+                ' and the class's n-th included date is stored at index n, the column that
+                ' ShowAttendance gives it, so DatesList can have at most 52 entries.
                 Dim intAttendanceArray(SelectList.Count, 52, 3) As Integer
                 'class, week date, member (0) vs. other (1) vs. teacher (2)
                 column = 1
                 StatusBarManager.Maximum = SelectList.Count()
                 For Each REClass As objREClass In SelectList
+                    ' DateIndex(w) is the number of included dates up to schedule week w.
+                    Dim DateIndex(51) As Integer
+                    Dim IncludedDates As Integer = 0
+                    For month = 0 To 51
+                        If REClass.Schedule(month) Then IncludedDates += 1
+                        DateIndex(month) = IncludedDates
+                    Next
                     With Households
                         For Each Item As objHousehold In .Records
                             If Item.IsMemberHousehold Then
@@ -805,7 +812,7 @@ Public Class Lists
                                         For month = 0 To 51
                                             If REClass.Schedule(month) Then
                                                 If .Item(month) Then
-                                                    intAttendanceArray(column, month + 1, intRadioButtons) += 1
+                                                    intAttendanceArray(column, DateIndex(month), intRadioButtons) += 1
                                                 End If
                                             End If
                                         Next
@@ -817,7 +824,7 @@ Public Class Lists
                                         For month = 0 To 51
                                             If REClass.Schedule(month) Then
                                                 If .Item(month) Then
-                                                    intAttendanceArray(column, month + 1, intRadioButtons) += 1
+                                                    intAttendanceArray(column, DateIndex(month), intRadioButtons) += 1
                                                 End If
                                             End If
                                         Next
@@ -830,7 +837,7 @@ Public Class Lists
                                         For month = 0 To 51
                                             If REClass.Schedule(month) Then
                                                 If .Item(month) Then
-                                                    intAttendanceArray(column, month + 1, intRadioButtons) += 1
+                                                    intAttendanceArray(column, DateIndex(month), intRadioButtons) += 1
                                                 End If
                                             End If
                                         Next
@@ -841,7 +848,7 @@ Public Class Lists
                                         For month = 0 To 51
                                             If REClass.Schedule(month) Then
                                                 If .Item(month) Then
-                                                    intAttendanceArray(column, month + 1, intRadioButtons) += 1
+                                                    intAttendanceArray(column, DateIndex(month), intRadioButtons) += 1
                                                 End If
                                             End If
                                         Next
@@ -1401,7 +1408,8 @@ Public Class Lists
                                     startDate = DateSerial(.AffiliationYear, 1, 1)
                                 End If
                                 ' Current members get blank end and reason cells. Dates are stored
-                                ' as text from CStr, in the current culture's format.
+                                ' as text from CStr, in the current culture's format, so the sort
+                                ' below compares them as dates.
                                 arrContacts.Add({"", .TitleFirstName, .LastNameSuffix, CStr(startDate), "", ""})
                             End If
                         End With
@@ -1433,9 +1441,9 @@ Public Class Lists
                     Case MembersListSortOptions.NAME
                         arrContacts.Sort(New ArrayFieldSortComparer({2, 1}, False))
                     Case MembersListSortOptions.JOINED
-                        arrContacts.Sort(New ArrayFieldSortComparer({3, 2, 1}, False))
+                        arrContacts.Sort(New ArrayFieldSortComparer({3, 2, 1}, False, True))
                     Case MembersListSortOptions.ENDED
-                        arrContacts.Sort(New ArrayFieldSortComparer({4, 2, 1}, False))
+                        arrContacts.Sort(New ArrayFieldSortComparer({4, 2, 1}, False, True))
                 End Select
 
             ' lastcol is 1 and RowHeadings stays Nothing, so the CSV gets no heading row. Each row

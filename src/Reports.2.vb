@@ -47,7 +47,7 @@ Partial Public Class Reports
         Select Case RepType
             ' For these reports a household is one donor. Its congregants' activity is tallied
             ' into the household row, and they get no rows of their own.
-            Case ReportTypes.ATTENDEE, ReportTypes.BELOWMIN, ReportTypes.PLEDGEEXEMPT, ReportTypes.DIDNOTRENEW
+            Case ReportTypes.ATTENDEE, ReportTypes.BELOWMIN, ReportTypes.PLEDGEEXEMPT, ReportTypes.DIDNOTRENEW, ReportTypes.NONCONTRIB
                 KeepTaxInfo = True
         End Select
         ' Comparing a fund with the next selected one needs at least two selected funds. With

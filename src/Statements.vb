@@ -271,6 +271,7 @@ Public Class Statements
                 Dim FundTransArray(,) As Collection = New Collection(0, 0) {}
                 StatusBarManager.Maximum = Recipients.Count
                 For Each ThisRecord As objDonorEntity In Recipients
+                    Dim StatementWritten As Boolean = False
                     If SendEmailVersion Then
                         FileName = UniqueFilename(DefaultFilename("Statements", ThisRecord.NameForFile & "_" & StatementPath))
                     End If
@@ -289,8 +290,9 @@ Public Class Statements
                                                    .NoAutoPay.Checked,
                                                    .SelectedFunds.Checked,
                                                    FundTransArray,
-                                                   AckAll)
-                    If Not IsNothing(PdfStmtDoc) Then 'there is at least one (there are other considerations along the way too)
+                                                   AckAll,
+                                                   StatementWritten)
+                    If StatementWritten Then
                         Success = True
                         If SendEmailVersion Then
                             ' The document must be closed before it can be attached, printed or
@@ -468,7 +470,8 @@ ExitSub1:
     ''' Appends one recipient's statement to PdfStmtDoc, or starts a new document when it is
     ''' Nothing, and returns the document. It returns the input unchanged when no fund qualifies,
     ''' and Nothing when the document cannot be created. On return, FundTrans holds the recipient's
-    ''' pledge and payment transactions by fund.
+    ''' pledge and payment transactions by fund, and StatementWritten tells whether this
+    ''' recipient's statement was added.
     ''' </summary>
     Private Shared Function GivePay_Statement(ByVal PdfStmtDoc As objPdfDocument,
                                               ByVal StatementType As StatementTypes,
@@ -484,7 +487,8 @@ ExitSub1:
                                               ByVal NoAutoPay As Boolean,
                                               ByVal SelectedFunds As Boolean,
                                               ByRef FundTrans As Collection(,),
-                                              ByVal PledgeAckOverride As Boolean) As objPdfDocument
+                                              ByVal PledgeAckOverride As Boolean,
+                                              ByRef StatementWritten As Boolean) As objPdfDocument
 
         Dim NbrColumns As Integer = 4
         Dim StmtTable As objPDFtable = Nothing
@@ -642,6 +646,7 @@ NextT:
                     PdfStmtDoc = SetStmtDoc(PdfStmtDoc, filename, StatementHeader, StatementFooter, ThisDonor)
                     If IsNothing(PdfStmtDoc) Then GoTo ExitSub
                     PrtResult = True
+                    StatementWritten = True
                     Select Case StatementType
                         Case StatementTypes.PLEDGEACK
                             With PdfStmtDoc

@@ -707,15 +707,18 @@ Public Class ArrayFieldSortComparer
     ' performs a multiple field compare
     Private SortFields() As Integer
     Private Reverse As Boolean = False
+    Private AsDates As Boolean = False
 
     ''' <summary>
     ''' fields lists the element indexes to compare, in priority order. For example {2, 0} compares
-    ''' element 2, then element 0 on a tie. Reverse applies to every field.
+    ''' element 2, then element 0 on a tie. Reverse applies to every field. With AsDates, two
+    ''' elements that both hold a date as text compare as dates.
     ''' </summary>
-    Public Sub New(ByVal fields() As Integer, Optional ByVal Reverse As Boolean = False)
+    Public Sub New(ByVal fields() As Integer, Optional ByVal Reverse As Boolean = False, Optional ByVal AsDates As Boolean = False)
         ' constructor
         Me.SortFields = fields
         Me.Reverse = Reverse
+        Me.AsDates = AsDates
     End Sub
 
     Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer _
@@ -724,10 +727,12 @@ Public Class ArrayFieldSortComparer
         Dim col As Integer = 0
         ' An empty fields array skips the loop, so every pair compares equal.
         For col = 0 To UBound(SortFields)
-            If x(SortFields(col)) < y(SortFields(col)) Then
+            Dim a As Object = x(SortFields(col)), b As Object = y(SortFields(col))
+            If AsDates AndAlso IsDate(a) AndAlso IsDate(b) Then a = CDate(a) : b = CDate(b)
+            If a < b Then
                 Return CInt(IIf(Reverse, 1, -1))
             End If
-            If x(SortFields(col)) > y(SortFields(col)) Then
+            If a > b Then
                 Return CInt(IIf(Reverse, -1, 1))
             End If
         Next

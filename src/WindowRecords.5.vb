@@ -818,7 +818,7 @@ Partial Public Class WindowRecords
         If CheckSave(True) Then
             StatusBarManager.Retrieving()
             'CongAssignmentType Button on Toolbar = handshake icon
-            Using FormVolunteering As New FormChecklist(CheckListStartupPosition, "Groups", Databases.Households.VolunteeringCategories(), Databases.Households.Volunteering(),
+            Using FormVolunteering As New FormChecklist(CheckListStartupPosition, "Volunteering", Databases.Households.VolunteeringCategories(), Databases.Households.Volunteering(),
                                                         AssignmentTypes.VOLUNTEERING, ThisCongregant, Database_MANAGER.UserAccess(UserAccessTypes.EDIT_GROUPS_VOLUNTEERING))
                 StatusBarManager.Clear()
                 FormVolunteering.ShowDialog()

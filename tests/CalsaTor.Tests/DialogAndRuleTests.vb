@@ -2,11 +2,11 @@ Imports System.IO
 Imports System.Drawing
 
 ' D2/D4 amount checks and the transaction type names, C10 a child's RE years, C9 moving a congregant, C15 restoring
-' an archived household, C16 a checklist assignment and I2 a password change: each through the window that opens it,
-' the Records window as WindowMain creates it.
+' an archived household, C16 a checklist assignment, a leader's tick on its own row and the volunteering checklist's
+' title, and I2 a password change: each through the window that opens it, the Records window as WindowMain creates it.
 Public Class DialogAndRuleTests
 
-    ''' <summary>The Smiths (Ann primary, Bob), the archived Jones household (Carl) and two groups.</summary>
+    ''' <summary>The Smiths (Ann primary, Bob), the archived Jones household (Carl) and three groups.</summary>
     Private Sub Seed()
         TestDatabase.Reset()
         TestDatabase.AddRows("RECORDS", "Households",
@@ -21,7 +21,8 @@ Public Class DialogAndRuleTests
                 "affiliationtype=M", "affiliationyear=2019", "primary=Y", "removeddate=1/2/2024", "removedreason=Moved"))
         TestDatabase.AddRows("RECORDS", "Groups",
             Row("Groups", "status=A", "id=1", "name=Choir", "order=1"),
-            Row("Groups", "status=A", "id=2", "name=Garden Club", "order=2"))
+            Row("Groups", "status=A", "id=2", "name=Garden Club", "order=2"),
+            Row("Groups", "status=A", "id=3", "name=Hiking", "order=3"))
         ' Settings C5: the last individual id given out.
         Dim fileName = Path.Combine(TestDatabase.DataFolder, CalsaTor.My.Resources.DatabaseName & "-SETTINGS", "Settings.csv")
         Dim lines = File.ReadAllLines(fileName)
@@ -180,6 +181,50 @@ Public Class DialogAndRuleTests
         Dim assignment = Rows("RECORDS", "Assignments").Single()
         Assert.Equal({"A", "1", "2", "1", Format(Now, "M/d/yyyy")},
                      {assignment("status"), assignment("personid"), assignment("activityid"), assignment("type"), assignment("startdate")})
+    End Sub
+
+    <Fact>
+    Public Sub LeaderTickIsKeptForItsOwnRow()
+        Seed()
+        Using driver As New DialogDriver
+            Assert.True(TestDatabase.SignIn(driver), String.Join(" | ", driver.Messages))
+            Dim ticked As New List(Of Integer)
+            driver.Answer(Of FormChecklist)(Sub(f)
+                                                f.CheckList2.SetItemChecked(1, True)
+                                                f.SaveButton.PerformClick()
+                                            End Sub)
+            Using main As New WindowMain
+                Dim w = OpenRecords(main)
+                Dim groups = w.CongCheckListMenu.Items.Cast(Of ToolStripItem)().Single(Function(i) i.Text = "Groups")
+                groups.PerformClick()
+                driver.Answer(Of FormChecklist)(Sub(f)
+                                                    ticked.AddRange(Enumerable.Range(0, f.CheckList2.Items.Count).Where(Function(i) f.CheckList2.GetItemChecked(i)))
+                                                    f.CloseButton.PerformClick()
+                                                End Sub)
+                groups.PerformClick()
+            End Using
+            Assert.Equal({1}, ticked)
+            Assert.Empty(driver.Messages)
+        End Using
+        Dim lead = Rows("RECORDS", "Assignments").Single()
+        Assert.Equal({"2", "2"}, {lead("activityid"), lead("type")})
+    End Sub
+
+    <Fact>
+    Public Sub VolunteeringChecklistIsTitledVolunteering()
+        Seed()
+        Using driver As New DialogDriver
+            Assert.True(TestDatabase.SignIn(driver), String.Join(" | ", driver.Messages))
+            Dim title As String = Nothing
+            driver.Answer(Of FormChecklist)(Sub(f)
+                                                title = f.Text
+                                                f.CloseButton.PerformClick()
+                                            End Sub)
+            Using main As New WindowMain
+                OpenRecords(main).CongCheckListMenu.Items.Cast(Of ToolStripItem)().Single(Function(i) i.Text = "Volunteering").PerformClick()
+            End Using
+            Assert.Equal("Volunteering - Ann Smith", title)
+        End Using
     End Sub
 
     <Fact>

@@ -123,6 +123,32 @@ Public Class DocumentTests
         End Using
     End Sub
 
+    ' F5: sorted by the date joined, in date order.
+    <Fact>
+    Public Sub MembersHistoryInOrderJoined()
+        TestDatabase.Reset()
+        TestDatabase.AddRows("RECORDS", "Households", Row("RECORDS", "Households", "status=A", "recordid=Lee-F5", "lookupname=Lee"))
+        For Each member In {"1,Al,1/15/2026", "2,Bea,3/3/2019", "3,Cy,5/5/2022"}
+            Dim cells = member.Split(","c)
+            TestDatabase.AddRows("RECORDS", "Individuals",
+                Row("RECORDS", "Individuals", "status=A", "recordid=Lee-F5", "id=" & cells(0), "firstname=" & cells(1), "lastname=Lee",
+                    "affiliationtype=M", "affiliationyear=" & Year(CDate(cells(2))), "startedmembershipdate=" & cells(2)))
+        Next
+        Using driver As New DialogDriver
+            Assert.True(TestDatabase.SignIn(driver), String.Join(" | ", driver.Messages))
+            Dim shown = ViewedDocuments(driver)
+            driver.Answer(Of FormSelectList)(Sub(f)
+                                                 f.SelectList.SetItemChecked(0, False)
+                                                 f.SelectList.SetItemChecked(1, True)
+                                                 f.ButtonPDF_OK.PerformClick()
+                                             End Sub)
+            Lists.Create(New ToolStripMenuItem(Lists.MEMBERS_HISTORY), EventArgs.Empty)
+            Assert.Equal(1, shown.Count)
+            Dim words = shown(0).Split(" "c).ToList()
+            Assert.Equal({"Bea", "Cy", "Al"}, words.Where(Function(w) {"Al", "Bea", "Cy"}.Contains(w)))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub MembershipStatisticsReport()
         Seed()

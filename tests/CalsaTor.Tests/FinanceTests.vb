@@ -177,6 +177,53 @@ Public Class FinanceTests
         End Using
     End Sub
 
+    ' J1: a household that gave is no non-contributor, nor are its members; one that gave nothing is listed once.
+    <Fact>
+    Public Sub NonContributorsAreListedOnceAndOnlyThoseWhoGaveNothing()
+        Seed()
+        TestDatabase.AddRows("RECORDS", "Households", Row("RECORDS", "Households", "status=A", "recordid=Green-F1", "lookupname=Green Gus"))
+        TestDatabase.AddRows("RECORDS", "Individuals",
+            Row("RECORDS", "Individuals", "status=A", "recordid=Green-F1", "id=6", "firstname=Gus", "lastname=Green",
+                "affiliationtype=M", "affiliationyear=2022", "primary=Y"))
+        Using driver As New DialogDriver
+            Assert.True(TestDatabase.SignIn(driver), String.Join(" | ", driver.Messages))
+            Dim shown = ViewedDocuments(driver)
+            Assert.Equal(2, Databases.Transactions.Funds.Count)
+            driver.Answer(Of FormOptions)(Sub(f) f.ButtonPDF_OK.PerformClick())
+            Using w As New WindowFinance
+                Choose(w, Reports.NONCONTRIBUTORS)
+            End Using
+            Assert.Equal(1, shown.Count)
+            Assert.Equal(1, shown(0).Split(" "c).Count(Function(word) word.StartsWith("Green")))
+            Assert.DoesNotContain("Smith", shown(0))
+        End Using
+    End Sub
+
+    ' J3: statements on paper for members, with labels: a label for each statement written, and only for those.
+    <Fact>
+    Public Sub StatementLabelsOnlyForStatementsWritten()
+        Seed()
+        Using driver As New DialogDriver
+            Assert.True(TestDatabase.SignIn(driver), String.Join(" | ", driver.Messages))
+            Dim shown = ViewedDocuments(driver)
+            Assert.Equal(2, Databases.Transactions.Funds.Count)
+            driver.Answer(Of FormOptions)(Sub(f)
+                                              f.MembersOnly.Checked = True
+                                              f.CreateLabels.Checked = True
+                                              f.ButtonPDF_OK.PerformClick()
+                                          End Sub)
+            driver.Answer(Of formSimpleSelectList)(Sub(f) f.ButtonOK.PerformClick())
+            Using w As New WindowFinance
+                Choose(w, Statements.CONTRIBUTIONS)
+            End Using
+            ' The Smiths' household statement (John and Mary gave nothing on their own) and its one label.
+            Assert.Equal(2, shown.Count)
+            Assert.Contains("John Smith Mary Smith 12 Elm St", shown(0))
+            Assert.Equal(1, shown(1).Split(" "c).Count(Function(word) word = "Elm"))
+            Assert.Empty(driver.Messages)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub FundAdded()
         Seed()

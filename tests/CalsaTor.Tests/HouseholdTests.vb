@@ -459,6 +459,69 @@ Public Class HouseholdTests
         Assert.Equal("0", Rows("RECORDS", "Households").Single(Function(h) h("recordid") = "Jones-A")("contribslink"))
     End Sub
 
+    ' D4: the donor's saved automatic payment shows when the form opens; Save changes it and Remove removes it.
+    <Fact>
+    Public Sub SavedAutomaticPaymentIsShownChangedAndRemoved()
+        SeedHouseholds()
+        Seed("FINANCE", "AutoPay", "id=1", "recordid=Jones-A", "type=3", "fund1=2", "amount1=20", "startdate=1/1/2025",
+             "nextdate=" & Format(Now.AddMonths(1), "M/d/yyyy"))
+        SetSetting(4, 3, Format(Now, "MM/dd/yyyy H:mm:ss"))
+        Using driver As New DialogDriver
+            SignIn(driver)
+            Using main As New WindowMain
+                Dim w = OpenRecords(main)
+                OpenContributions(w)
+                Dim shown As String = Nothing
+                Dim saved As List(Of Dictionary(Of String, String)) = Nothing
+                OnDialog(Of FormTransaction)(driver, Sub(f)
+                                                         shown = f.TotalAmt.Text
+                                                         ' Nothing to change when no payment shows.
+                                                         If shown <> "" Then
+                                                             f.TotalAmt.Text = "35" : f.FundAmt_1.Text = "35"
+                                                             f.SaveButton.PerformClick()
+                                                             saved = Rows("FINANCE", "AutoPay")
+                                                             f.RemoveButton.PerformClick()
+                                                         End If
+                                                         f.CloseButton.PerformClick()
+                                                     End Sub)
+                w.AutoPayButton.PerformClick()
+                Assert.Equal("20.00", shown)
+                Assert.Equal({"1"}, saved.Select(Function(a) a("id")))
+                Assert.Equal("35", CStr(Value.ToDecimal(saved(0)("amount1"))))
+            End Using
+            Assert.Equal({"Start Date has already passed.  Enter this automatic payment?", "PERMANENTLY remove this automatic payment?"}, driver.Messages)
+        End Using
+        Assert.Empty(Rows("FINANCE", "AutoPay"))
+    End Sub
+
+    ' D8: a household's only gift reassigned to a member who has gifts of her own hangs after her oldest one.
+    <Fact>
+    Public Sub ReassignedGiftJoinsTheEndOfTheMembersChain()
+        SeedHouseholds()
+        Seed("TRANSACTIONS1", "Sheet 1", "id=1", "recordid=Jones-A", "subrecordid=4", "type=1", "fund1=1", "amount1=10", "date=1/5/2026")
+        Seed("TRANSACTIONS1", "Sheet 1", "id=2", "recordid=Jones-A", "subrecordid=4", "type=1", "fund1=1", "amount1=20", "date=2/5/2026", "nextlink=1")
+        Seed("TRANSACTIONS1", "Sheet 1", "id=3", "recordid=Jones-A", "type=1", "fund1=1", "amount1=30", "date=" & Today)
+        SetSetting(7, 3, "3")
+        ' The household's chain is gift 3; Ann's is 2 -> 1.
+        Dim records = Path.Combine(TestDatabase.DataFolder, CalsaTor.My.Resources.DatabaseName & "-RECORDS")
+        File.WriteAllText(Path.Combine(records, "Households.csv"), File.ReadAllText(Path.Combine(records, "Households.csv")).Replace("""Jones-A"",""0""", """Jones-A"",""3"""))
+        File.WriteAllText(Path.Combine(records, "Individuals.csv"), File.ReadAllText(Path.Combine(records, "Individuals.csv")).Replace("""Jones-A"",,""4""", """Jones-A"",""2"",""4"""))
+        Using driver As New DialogDriver
+            SignIn(driver)
+            Using main As New WindowMain
+                Dim w = OpenRecords(main)
+                OpenContributions(w)
+                AnswerLookup(driver, "Ann Jones")
+                w.ReassignTransactionsButton.PerformClick()
+            End Using
+            Assert.Empty(driver.Messages)
+        End Using
+        Dim entries = Rows("TRANSACTIONS1", "Sheet 1")
+        Assert.All(entries, Sub(t) Assert.Equal({"Jones-A", "4"}, {t("recordid"), t("subrecordid")}))
+        Assert.Equal({"3", "1", "0"}, entries.Select(Function(t) CStr(Val(t("nextlink")))))
+        Assert.Equal("2", Person("Ann")("contribslink"))
+    End Sub
+
     ' E1-E5: an organization added (a blank name refused first), a second one, browsing, an edit, archiving the first
     ' and restoring it.
     <Fact>

@@ -1,8 +1,8 @@
 Imports System.Reflection
 
-' F8-F11 groups and the Membership edit lists, G6-G10 classes, H2-H4 volunteering, I1, I3, I6, I7, I11 settings: each
-' job through its window's own handlers, the window created as WindowMain creates it, its dialogs answered by the
-' DialogDriver.
+' F8-F11 groups and the Membership edit lists, G4 the attendance summary, G6-G10 classes, H2-H4 volunteering, I1, I3,
+' I6, I7, I11 settings: each job through its window's own handlers, the window created as WindowMain creates it, its
+' dialogs answered by the DialogDriver.
 Public Class WindowJobTests
 
     ''' <summary>Signs in on a fresh copy of the empty database, after the seed rows were added.</summary>
@@ -324,6 +324,30 @@ Public Class WindowJobTests
             Assert.Equal({"1", "2"}, Column("RECORDS", "Assignments", "attendance"))
             Assert.Empty(driver.Messages)
             w.Close()
+        End Using
+    End Sub
+
+    ' G4: the summary by class counts each date's attendance under that date, after an excluded date too.
+    <Fact>
+    Public Sub AttendanceSummaryCountsUnderTheirDates()
+        Using driver As New DialogDriver
+            TestDatabase.Reset()
+            SeedHousehold()
+            ' Weekly 1/5 to 2/2 without 1/12; Tim attended on 1/19 (schedule week 2).
+            Seed("RECORDS", "Classes", "id=1", "name=Sunday School", "order=1", "frequency=3", "startdate=1/5/2025", "enddate=2/2/2025",
+                 "included=ffffffffffffd", "sessions=1")
+            Seed("RECORDS", "Assignments", "personid=3", "activityid=1", "type=11", "startdate=1/1/2025", "attendance=4")
+            SignIn(driver)
+            Dim shown = ViewedDocuments(driver)
+            driver.Answer(Of FormSelectList)(Sub(f)
+                                                 f.SelectList.SetItemChecked(0, True)
+                                                 f.ButtonPDF_OK.PerformClick()
+                                             End Sub)
+            Lists.Create(New ToolStripMenuItem(Lists.RE_ATTENDANCE_SUMMARY), EventArgs.Empty)
+            Assert.Equal(1, shown.Count)
+            ' Columns 01/05, 01/19, 01/26, 02/02.
+            Assert.Contains("Sunday School - 1 - -", shown(0))
+            Assert.Contains("TOTALS - 1 - -", shown(0))
         End Using
     End Sub
 
