@@ -226,16 +226,15 @@ Public Class Database_Transactions : Implements IDisposable
         Dim NewTail As objTransaction = Nothing
         Dim AutoPay As objAutomaticPayment
 
-        If NewDonor.HasTransactions Then
-            For Each TA In DonorRecords(NewDonor, Nothing)
-                ' The record with NextLink 0 is the tail of the chain, so OrigDonor's chain is
-                ' hung after it.
-                If TA.NextLink = 0 Then
-                    NewTail = TA
-                    Exit For
-                End If
-            Next
-        End If
+        ' DonorRecords is empty when NewDonor has no transactions.
+        For Each TA In DonorRecords(NewDonor, Nothing)
+            ' The record with NextLink 0 is the tail of the chain, so OrigDonor's chain is hung
+            ' after it.
+            If TA.NextLink = 0 Then
+                NewTail = TA
+                Exit For
+            End If
+        Next
 
         For Each TT In DonorRecords(OrigDonor, Nothing, True)
             With TT
