@@ -10,6 +10,11 @@ Public Class formEditSchedule
     ''' clears it once the form is filled.
     ''' </summary>
     Private IgnoreValueChanged As Boolean = True
+    ''' <summary>
+    ''' Mono's DateTimePicker raises no CloseUp, and a sent Alt+Down does not open its calendar but
+    ''' crashes its X11 keyboard input.
+    ''' </summary>
+    Private Shared ReadOnly OnMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
 
     Public Sub New(Caption As String, ByRef Schedule As objSchedule, Optional CanEdit As Boolean = True)
         ' This call is required by the designer.
@@ -155,6 +160,13 @@ Public Class formEditSchedule
         IgnoreValueChanged = False
         LastDate_ValueChanged(Nothing, Nothing)
     End Sub
+    ''' <summary>
+    ''' Under Mono the closing calendar hands the focus back to its picker, which stands in for CloseUp.
+    ''' </summary>
+    Private Sub Date_GotFocus(sender As Object, e As EventArgs) Handles FirstDate.GotFocus, LastDate.GotFocus
+        If Not (OnMono AndAlso IgnoreValueChanged) Then Exit Sub
+        If sender Is FirstDate Then FirstDate_CloseUp(sender, e) Else LastDate_CloseUp(sender, e)
+    End Sub
 
     Private Sub FirstDate_ValueChanged(sender As Object, e As EventArgs) Handles FirstDate.ValueChanged
         If IgnoreValueChanged Then Exit Sub
@@ -187,11 +199,12 @@ Public Class formEditSchedule
     Private Sub LastDate_ValueChanged(sender As Object, e As EventArgs) Handles LastDate.ValueChanged
         If IgnoreValueChanged Then Exit Sub
         With LastDate
-            ' An earlier last date is not stored; the calendar reopens so it can be picked again.
+            ' An earlier last date is not stored; the calendar reopens (not under Mono) so it can be
+            ' picked again.
             If .Value < FirstDate.Value Then
                 MsgBox("Cannot be earlier than " & CStr(FirstDate.Tag), MsgBoxStyle.OkOnly, CStr(.Tag))
                 .Select()
-                SendKeys.Send("%{DOWN}") 'Open the calendar on the DateTimePicker
+                If Not OnMono Then SendKeys.Send("%{DOWN}") 'Open the calendar on the DateTimePicker
             Else
                 editSchedule.EndDate = .Value
                 ShowDatesList()
@@ -204,7 +217,7 @@ Public Class formEditSchedule
             If .Value < FirstDate.Value Then
                 MsgBox("Cannot be earlier than " & CStr(FirstDate.Tag), MsgBoxStyle.OkOnly, CStr(.Tag))
                 .Select()
-                SendKeys.Send("%{DOWN}") 'Open the calendar on the DateTimePicker
+                If Not OnMono Then SendKeys.Send("%{DOWN}") 'Open the calendar on the DateTimePicker
             End If
         End With
         Return False

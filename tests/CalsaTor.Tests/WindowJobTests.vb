@@ -306,6 +306,34 @@ Public Class WindowJobTests
         End Using
     End Sub
 
+    ' G7 as Mono runs it: its picker raises no CloseUp, and its closing calendar hands the focus back.
+    <Fact>
+    Public Sub ADatePickedInTheCalendarIsKeptAndAnEarlierLastDateRefused()
+        Using driver As New DialogDriver
+            TestDatabase.Reset()
+            Seed("RECORDS", "Classes", "id=1", "name=Sunday School", "order=1")
+            SignIn(driver)
+            Dim w = Open(Of WindowEducation)("ItemsPage")
+            Const Hidden = BindingFlags.NonPublic Or BindingFlags.Instance
+            OnDialog(Of formEditSchedule)(driver, Sub(f)
+                                                       f.Frequency.SelectedIndex = ScheduleFrequencies.Weekly
+                                                       GetType(DateTimePicker).GetMethod("DropDownMonthCalendar", Hidden).Invoke(f.LastDate, Nothing)
+                                                       f.LastDate.Value = f.FirstDate.Value.AddDays(36)
+                                                       GetType(DateTimePicker).GetMethod("HideMonthCalendar", Hidden).Invoke(f.LastDate, Nothing)
+                                                       Application.DoEvents()
+                                                       ' Refused with a message, and the dialog goes on.
+                                                       f.LastDate.Value = f.FirstDate.Value.AddDays(-1)
+                                                       Application.DoEvents()
+                                                       f.DoneButton.PerformClick()
+                                                   End Sub)
+            Click(w.EditScheduleButton)
+            Assert.Equal({"Cannot be earlier than First Date"}, driver.Messages)
+            Assert.Equal({Formatted.AsDateShort(Now.Date.AddDays(35))}, Column("RECORDS", "Classes", "enddate"))
+            Assert.Equal(6, w.ClassDatesList.Items.Count)
+            w.Close()
+        End Using
+    End Sub
+
     ' G8
     <Fact>
     Public Sub AttendanceIsTakenForTheSelectedDate()
