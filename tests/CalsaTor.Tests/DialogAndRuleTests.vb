@@ -37,6 +37,11 @@ Public Class DialogAndRuleTests
         Return String.Join(",", TestDatabase.Sheet("RECORDS", title)(0).Select(Function(h) If(values.ContainsKey(h), """" & values(h) & """", "")))
     End Function
 
+    ''' <summary>The Records window's checklist menu entry with this text.</summary>
+    Private Shared Function ChecklistItem(w As WindowRecords, text As String) As ToolStripItem
+        Return w.CongCheckListMenu.Items.Cast(Of ToolStripItem)().Single(Function(i) i.Text = text)
+    End Function
+
     ''' <summary>Shows the main window; its Shown handler opens the Records window as the first MDI child.</summary>
     Private Shared Function OpenRecords(main As WindowMain) As WindowRecords
         main.Show()
@@ -162,7 +167,7 @@ Public Class DialogAndRuleTests
                                             End Sub)
             Using main As New WindowMain
                 Dim w = OpenRecords(main)
-                Dim groups = w.CongCheckListMenu.Items.Cast(Of ToolStripItem)().Single(Function(i) i.Text = "Groups")
+                Dim groups = ChecklistItem(w, "Groups")
                 groups.PerformClick()
                 ' The checklist's right edge at the Records window's top right corner, on screen.
                 Dim corner = w.PointToScreen(New Point(w.ClientSize.Width, 0))
@@ -195,7 +200,7 @@ Public Class DialogAndRuleTests
                                             End Sub)
             Using main As New WindowMain
                 Dim w = OpenRecords(main)
-                Dim groups = w.CongCheckListMenu.Items.Cast(Of ToolStripItem)().Single(Function(i) i.Text = "Groups")
+                Dim groups = ChecklistItem(w, "Groups")
                 groups.PerformClick()
                 driver.Answer(Of FormChecklist)(Sub(f)
                                                     ticked.AddRange(Enumerable.Range(0, f.CheckList2.Items.Count).Where(Function(i) f.CheckList2.GetItemChecked(i)))
@@ -221,7 +226,7 @@ Public Class DialogAndRuleTests
                                                 f.CloseButton.PerformClick()
                                             End Sub)
             Using main As New WindowMain
-                OpenRecords(main).CongCheckListMenu.Items.Cast(Of ToolStripItem)().Single(Function(i) i.Text = "Volunteering").PerformClick()
+                ChecklistItem(OpenRecords(main), "Volunteering").PerformClick()
             End Using
             Assert.Equal("Volunteering - Ann Smith", title)
         End Using

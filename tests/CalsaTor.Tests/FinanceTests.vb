@@ -47,6 +47,17 @@ Public Class FinanceTests
             Row("TRANSACTIONS1", "Sheet 1", "id=3", "recordid=Smith-F1", "type=1", "fund1=2", "amount1=30", "date=" & Today, "nextlink=1"))
     End Sub
 
+    ''' <summary>
+    ''' Signs in and returns the documents the viewer is handed; the funds load (pumping messages) before the options
+    ''' dialog does, as once a window has shown them.
+    ''' </summary>
+    Private Function SignInForDocuments(driver As DialogDriver) As List(Of String)
+        Assert.True(TestDatabase.SignIn(driver), String.Join(" | ", driver.Messages))
+        Dim shown = ViewedDocuments(driver)
+        Assert.Equal(2, Databases.Transactions.Funds.Count)
+        Return shown
+    End Function
+
     ''' <summary>Clicks the window's entry with this text, in whichever of its lists holds it.</summary>
     Private Sub Choose(window As WindowFinance, text As String)
         Dim lists = {window.ReportsList1, window.ReportsList2, window.ReportsList3, window.AdminList}
@@ -95,10 +106,7 @@ Public Class FinanceTests
     Public Sub ContributionsSummaryTotalsTheGifts()
         Seed()
         Using driver As New DialogDriver
-            Assert.True(TestDatabase.SignIn(driver), String.Join(" | ", driver.Messages))
-            Dim shown = ViewedDocuments(driver)
-            ' The funds load (pumping messages) before the options dialog does, as once a window has shown them.
-            Assert.Equal(2, Databases.Transactions.Funds.Count)
+            Dim shown = SignInForDocuments(driver)
             driver.Answer(Of FormOptions)(Sub(f) f.ButtonPDF_OK.PerformClick())
             Using w As New WindowFinance
                 Choose(w, Reports.CONTRIBUTIONS_SUMMARY)
@@ -121,9 +129,7 @@ Public Class FinanceTests
     Public Sub DepositRecordedAndReported()
         Seed()
         Using driver As New DialogDriver
-            Assert.True(TestDatabase.SignIn(driver), String.Join(" | ", driver.Messages))
-            Dim shown = ViewedDocuments(driver)
-            Assert.Equal(2, Databases.Transactions.Funds.Count)
+            Dim shown = SignInForDocuments(driver)
             driver.Answer(Of FormOptions)(Sub(f) f.ButtonPDF_OK.PerformClick())
             driver.Answer(Of formSimpleSelectList)(Sub(f) f.ButtonOK.PerformClick())
             Using w As New WindowFinance
@@ -159,9 +165,7 @@ Public Class FinanceTests
     Public Sub StatementsForAllDonors()
         Seed()
         Using driver As New DialogDriver
-            Assert.True(TestDatabase.SignIn(driver), String.Join(" | ", driver.Messages))
-            Dim shown = ViewedDocuments(driver)
-            Assert.Equal(2, Databases.Transactions.Funds.Count)
+            Dim shown = SignInForDocuments(driver)
             driver.Answer(Of FormOptions)(Sub(f) f.ButtonPDF_OK.PerformClick())
             Using w As New WindowFinance
                 Choose(w, Statements.CONTRIBUTIONS)
@@ -186,9 +190,7 @@ Public Class FinanceTests
             Row("RECORDS", "Individuals", "status=A", "recordid=Green-F1", "id=6", "firstname=Gus", "lastname=Green",
                 "affiliationtype=M", "affiliationyear=2022", "primary=Y"))
         Using driver As New DialogDriver
-            Assert.True(TestDatabase.SignIn(driver), String.Join(" | ", driver.Messages))
-            Dim shown = ViewedDocuments(driver)
-            Assert.Equal(2, Databases.Transactions.Funds.Count)
+            Dim shown = SignInForDocuments(driver)
             driver.Answer(Of FormOptions)(Sub(f) f.ButtonPDF_OK.PerformClick())
             Using w As New WindowFinance
                 Choose(w, Reports.NONCONTRIBUTORS)
@@ -204,9 +206,7 @@ Public Class FinanceTests
     Public Sub StatementLabelsOnlyForStatementsWritten()
         Seed()
         Using driver As New DialogDriver
-            Assert.True(TestDatabase.SignIn(driver), String.Join(" | ", driver.Messages))
-            Dim shown = ViewedDocuments(driver)
-            Assert.Equal(2, Databases.Transactions.Funds.Count)
+            Dim shown = SignInForDocuments(driver)
             driver.Answer(Of FormOptions)(Sub(f)
                                               f.MembersOnly.Checked = True
                                               f.CreateLabels.Checked = True
