@@ -78,7 +78,7 @@ Public NotInheritable Class ConstantContactCredentials
     Dim record(4) As String
     record(1) = AsBoolean(Enabled)
     record(2) = Username
-    record(3) = EncryptPassword(Username.ToLower(), Password)
+    record(3) = EncryptPassword(To_String(Username).ToLower(), Password)
     record(4) = APIKey
     Return record
   End Function
@@ -117,6 +117,7 @@ Public NotInheritable Class ConstantContactInterface
 
       Do
         Try
+          pLists = New Collection
           ' Lists arrive in chunks. nextchunkID is passed by reference and is blank after the last
           ' chunk, which ends the inner loop.
           CCAllLists = ConstantContactUtility.Utility.GetUserContactListCollection(ConstantContactCredentials.AuthenticationData, nextchunkID)
@@ -136,6 +137,7 @@ Public NotInheritable Class ConstantContactInterface
               Exit Do
             End If
           Loop
+          TryAgainFlag = False
         Catch ex As Exception
           TryAgainFlag = TryAgain(ex, NameOf(ConstantContactInterface) & "." & NameOf(LoadCCLists), TryAgainFlag)
         End Try
