@@ -104,11 +104,10 @@ Implements IDisposable
     End Sub
 
     ''' <summary>
-    ''' Returns Nothing if the sync was cancelled or failed. The field is cleared before waiting, so
-    ''' a second call after completion also returns Nothing.
+    ''' Returns Nothing if the sync was cancelled or failed. A call after completion returns the
+    ''' stored result.
     ''' </summary>
     Public Function UnmatchedContacts() As List(Of Contact)
-        UnmatchedContactsList = Nothing
         WaitForCCSyncToComplete()
         Return UnmatchedContactsList
     End Function
@@ -139,8 +138,8 @@ Implements IDisposable
         Dim NextToken As String = ""
 
         Try
-            ' Pages are fetched until NextToken is blank. A failure part way through is only
-            ' logged, and the sync carries on with the contacts already collected.
+            ' Pages are fetched until NextToken is blank. A failure part way through is
+            ' logged and ends the sync as failed.
             ContactsFound = Utility.GetContactCollection(ConstantContactCredentials.AuthenticationData, NextToken)
             Do
                 If BackgroundWorker.CancellationPending Then GoTo SyncCancelled
@@ -155,6 +154,7 @@ Implements IDisposable
             Loop
         Catch ex As Exception
             ExceptionHandling.Log(ex, "CCSyncWorker.GetContactCollection")
+            Throw
         End Try
 
         With CongregantsDB
@@ -265,22 +265,25 @@ SkipToNextCongregantMatch:
                             If .IsActive Then
                                 If Check.IsNotBlank(.EmailAddress) Then
                                     Dim CC_Contact As Contact = Nothing
+                                    Dim SearchFailed As Boolean = False
                                     Try
                                         NextToken = ""
                                         Dim EmailAddresses() As String = {.EmailAddress.ToLower.Trim}
                                         Dim SearchResults As List(Of Contact) = Utility.SearchContactByEmail(ConstantContactCredentials.AuthenticationData, EmailAddresses, NextToken)
                                         ' Links only on exactly one result. A failed search is
-                                        ' swallowed, which leads to creating a new contact.
+                                        ' logged and no new contact is created.
                                         If SearchResults.Count = 1 Then
                                             CC_Contact = SearchResults(0)
                                             .ConstantContactID = CC_Contact.Id
                                             .ConstantContactStatus = CC_Contact.Status
                                             UpdateCongregant = True
                                         End If
-                                    Catch
+                                    Catch ex As Exception
+                                        ExceptionHandling.Log(ex, "CCSyncWorker.SearchContactByEmail:" & .Name)
+                                        SearchFailed = True
                                     End Try
                                     ' Opted-out congregants never get a new contact created.
-                                    If CC_Contact Is Nothing AndAlso Not .EmailOptOut Then
+                                    If CC_Contact Is Nothing AndAlso Not SearchFailed AndAlso Not .EmailOptOut Then
                                         Try
                                             CC_Contact = New Contact
                                             CC_Contact.OptInSource = ContactOptSource.ActionByOwner
