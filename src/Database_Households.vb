@@ -707,6 +707,9 @@ Public Class Database_Households
                     yeardate &= Format(CDate(.EndDate), "MMMyyyy")
                 End If
             End With
+            If yeardate.Length > 0 Then
+                classcoll.Add(item, item.ID)
+            End If
         Next
         Return classcoll
     End Function
@@ -879,7 +882,7 @@ Public Class Database_Households
 
         For Each assignment In GetAssignments(Individual)
             If assignment.IsActive Then
-                newcoll.Add(assignment, assignment.ActivityID)
+                newcoll.Add(assignment, assignment.Key)
             End If
         Next
 
