@@ -627,7 +627,7 @@ EndSub:
 
     Private Sub Backup_RunWorkerCompleted(ByVal worker As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackupWorker.RunWorkerCompleted
         If e.Error IsNot Nothing Then
-            ExceptionHandling.Log(e.Error, "Database_MANAGER.Backup_DoWork:" & e.Result)
+            ExceptionHandling.Log(e.Error, "Database_MANAGER.Backup_DoWork")
         End If
         ' DoWork's outer loop ends only on cancellation, so it returns uncancelled only when it
         ' throws. Clearing the reference then lets BackgroundBackup start a new worker. A
