@@ -422,7 +422,7 @@ Public Class Database_Settings : Implements IDisposable
 
     Public Sub UpdateDepositTypes()
 
-        Dim dt As Collection = DepositTypes
+        Dim dt As Collection = If(pDepositTypes, DepositTypes)
 
         ' Index 0 is left empty so that element i holds deposit type i, the same layout
         ' DepositTypes reads.
