@@ -20,12 +20,13 @@ Public Class FileSystemInterface
             With objFile
                 If .CreateFile(Filename,
                                DocName,
-                               Encoding.ASCII) Then
+                               New UTF8Encoding(False)) Then
                     ' Every item must be a String array, or the cast throws.
                     For Each Row As String() In Rows
                         .AddCSV(Row)
                     Next
-                    Return True
+                    .Close()
+                    Return Not .Failed
                 Else
                     Return False
                 End If
@@ -46,7 +47,8 @@ Public Class FileSystemInterface
                     For Each Line As String In Lines
                         .AddLine(Line)
                     Next
-                    Return True
+                    .Close()
+                    Return Not .Failed
                 Else
                     Return False
                 End If
@@ -191,6 +193,11 @@ Public Class FileSystemInterface
         Private SaveName As String = ""
         Private FileStream As StreamWriter = Nothing
         Private FileError As Boolean = False
+        Public ReadOnly Property Failed As Boolean
+            Get
+                Return FileError
+            End Get
+        End Property
         Public Overloads Sub Dispose() Implements IDisposable.Dispose
             Dispose(True)
             GC.SuppressFinalize(Me)
@@ -198,13 +205,15 @@ Public Class FileSystemInterface
         Private disposed As Boolean = False
         Private Overloads Sub Dispose(ByVal disposing As Boolean)
             ' The flag makes repeated Close or Dispose calls harmless. Errors while closing are
-            ' ignored.
+            ' logged and set FileError.
             If Not (Me.disposed) Then
                 Try
                     If FileStream IsNot Nothing Then
                         FileStream.Close()
                     End If
-                Catch
+                Catch ex As Exception
+                    ExceptionHandling.Log(ex, "FileSystemInterface.objTextFile.Close:" & SaveName)
+                    FileError = True
                 Finally
                     FileStream = Nothing
                 End Try
