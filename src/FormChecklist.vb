@@ -214,7 +214,7 @@ Public Class FormChecklist
                         If (Not ShowActiveOnly Or obj.IsActive) AndAlso (AllActivities Or obj.CategoryID = CategoryID) Then
                             Dim IsInAssn1 As Boolean = DataColl1.Contains(obj.ID)
                             Dim IsInAssn2 As Boolean = False
-                            If Not ThisPerson.IsChild Then
+                            If Not (ThisPerson.IsChild AndAlso AssignmentType1 = AssignmentTypes.STUDENT) Then
                                 IsInAssn2 = DataColl2.Contains(obj.ID)
                             End If
                             If IsInAssn1 Or IsInAssn2 Then
@@ -272,7 +272,7 @@ Public Class FormChecklist
                         If (Not ShowActiveOnly Or obj.IsActive) AndAlso (AllActivities Or obj.CategoryID = CategoryID) Then
                             Dim IsInAssn1 As Boolean = DataColl1.Contains(obj.ID)
                             Dim IsInAssn2 As Boolean = False
-                            If Not ThisPerson.IsChild Then
+                            If Not (ThisPerson.IsChild AndAlso AssignmentType1 = AssignmentTypes.STUDENT) Then
                                 IsInAssn2 = DataColl2.Contains(obj.ID)
                             End If
                             ' When editable, every filtered activity is listed so that it can be
@@ -368,7 +368,7 @@ Public Class FormChecklist
                         Dim AskedToSaveHistory As Boolean = False
                         Dim SaveHistory As Boolean = False
                         UpdateAssignments(CheckList1, DataColl1, AssignmentType1, AskedToSaveHistory, SaveHistory)
-                        If Not ThisPerson.IsChild Then
+                        If Not (ThisPerson.IsChild AndAlso AssignmentType1 = AssignmentTypes.STUDENT) Then
                             UpdateAssignments(CheckList2, DataColl2, AssignmentType2, AskedToSaveHistory, SaveHistory)
                         End If
                     End If
