@@ -100,8 +100,10 @@ Public Class FormDatabaseUsers
         .Enabled = False
         ' The index is taken before CheckSave, which may save or cancel and reload the list.
         Dim index As Integer = .SelectedIndex
+        Dim selectedName As String = If(index >= 0, .GetItemText(.SelectedItem), "")
 
         If CheckSave() Then
+          If index >= 0 Then index = .FindStringExact(selectedName)
           .SelectedIndex = index
           Me.DatabaseUserFrame.Visible = (.SelectedIndex >= 0)
           Me.RemoveButton.Enabled = Me.DatabaseUserFrame.Visible
@@ -236,6 +238,7 @@ Public Class FormDatabaseUsers
       If Not Me.EditGeneral.Checked Then
         Me.EditRE.Checked = False
         Me.EditMembership.Checked = False
+        Me.EditGroupsVolunteering.Checked = False
       End If
 
     End If
@@ -383,8 +386,8 @@ Public Class FormDatabaseUsers
         If MsgBox("PERMANENTLY remove this database user?", MsgBoxStyle.ApplicationModal + MsgBoxStyle.DefaultButton2 + MsgBoxStyle.YesNo + MsgBoxStyle.Question, Me.ThisUser.UserName) = MsgBoxResult.Yes Then
           Me.ThisUser.Remove()
           Me.ThisUser = Nothing
-          ShowDatabaseUsers(0)
           Me.FormChanged = False
+          ShowDatabaseUsers(0)
         End If
       End If
     End With
