@@ -225,7 +225,7 @@ Public Class FormEditNames
             Changed = True
             '
         End Select
-        .SelectedIndex = .Items.Count - 1
+        .SelectedIndex = If(.Sorted, .FindStringExact(Response), .Items.Count - 1)
       End If
     End With
   End Sub
@@ -302,6 +302,7 @@ Public Class FormEditNames
         Dim Item As Object = .SelectedItem
         ' Work out the target index before RemoveAt, because removing the item drops the
         ' selection. An item at 3 is removed and put back at 2.
+        .Sorted = False
         Dim index As Integer = .SelectedIndex - 1
         .Items.RemoveAt(.SelectedIndex)
         .Items.Insert(index, Item)
@@ -317,6 +318,7 @@ Public Class FormEditNames
     With NamesList
       If .SelectedIndex < .Items.Count - 1 Then
         Dim Item As Object = .SelectedItem
+        .Sorted = False
         Dim index As Integer = .SelectedIndex + 1
         .Items.RemoveAt(.SelectedIndex)
         .Items.Insert(index, Item)
@@ -329,7 +331,7 @@ Public Class FormEditNames
 
   Private Sub SortButton_Click(ByVal sender As System.Object,
                                ByVal e As System.EventArgs) Handles SortButton.Click
-    ' Sorted stays True after this, so items added later are placed alphabetically as well.
+    ' Sorted stays True until an item is moved, so items added meanwhile are placed alphabetically as well.
     NamesList.Sorted = True
     Changed = True
     OrderChanged = True
