@@ -121,6 +121,7 @@ Public Class FormOptions
         End If
 
         SetDefaultOptions()
+        If Not SelectedFunds.Checked Then OrigTaxDedOnly = TaxDedOnly.Enabled
     End Sub
 
 	Private Sub PDF_OK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonPDF_OK.Click
