@@ -163,6 +163,7 @@ Public Class GoogleSpreadsheet
     ''' _RunWorkerCompleted doesn't happen until the Worker is really cancelled. 
     ''' </summary>
     Private Sub StartBackgroundGetVersion()
+        If BackgroundGetVersion IsNot Nothing AndAlso BackgroundGetVersion.IsBusy Then Exit Sub
         BackgroundGetVersion = New System.ComponentModel.BackgroundWorker
         BackgroundGetVersion.WorkerReportsProgress = True
         BackgroundGetVersion.WorkerSupportsCancellation = True
