@@ -135,11 +135,12 @@ Public Class GoogleWorksheet
     End Sub
 
     Private Sub WaitUntilLoaded()
-        ' A failed load is only logged and leaves Loaded False, so this loop starts another load
-        ' until one succeeds.
+        ' A failed load is only logged and leaves Loaded False, so the caller gets an exception
+        ' when no load succeeds.
         Do While Not Loaded
             LoadData()
             WaitForLoader()
+            If Not Loaded Then Throw New InvalidOperationException("GoogleWorksheet.WaitUntilLoaded:" & Name)
         Loop
     End Sub
 
@@ -319,9 +320,7 @@ Public Class GoogleWorksheet
                     NewRow(col) = entry(ColName)
                 End If
             Next
-            ' Added to the cache before sending, so the cache already includes the row if the
-            ' append fails.
-            .Values.Add(NewRow)
+            ' Added to the cache only once the append succeeds.
         End With
 
         Dim appendRange = New ValueRange With {
@@ -344,6 +343,7 @@ Public Class GoogleWorksheet
                 ' subtracting 1 gives index 11 in sheetGrid.Values, where index 0 is the header
                 ' row.
                 AddRecord = Value.ToInteger(Mid(response.Updates.UpdatedRange, firstRow + 2, InStr(response.Updates.UpdatedRange, ":", CompareMethod.Text) - firstRow - 2)) - 1
+                sheetGrid.Values.Add(NewRow)
                 Exit Do
             Catch ex As Exception
                 If GoogleInterface.TryAgain(retry, ex, "GoogleWorksheet.AddRecord:" & Name) Then Continue Do
