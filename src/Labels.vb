@@ -129,7 +129,7 @@ NextHousehold:
             With GetLabelsType
                 ' Index 2 preselects Sheet_of_30.
                 .SelectList.SelectedIndex = 2
-                .ShowDialog()
+                If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                 LabelsType = .SelectList.SelectedIndex
             End With
         End Using
