@@ -94,11 +94,13 @@ Namespace My
             EmailInterface.ResetSmtpClient()
             Try
                 Dim OpenForms As FormCollection = Application.OpenForms     ' On shutdown error, this collection becomes empty
-                ' Always takes item 0, relying on Dispose to remove each form from OpenForms so
-                ' the count falls.
-                While OpenForms.Count > 0
+                ' Takes the first form not yet passed over, relying on Dispose to remove each form
+                ' from OpenForms so the count falls; a form that stays in the collection is passed over.
+                Dim FormIndex As Integer = 0
+                While OpenForms.Count > FormIndex
+                    Dim CountBefore As Integer = OpenForms.Count
                     Try
-                        With OpenForms.Item(0)
+                        With OpenForms.Item(FormIndex)
                             If Not .IsDisposed Then
                                 .Dispose()                 ' Should cause the dispose event in the main form
                             End If
@@ -106,6 +108,7 @@ Namespace My
                     Catch Ex As Exception
                         ExceptionHandling.Log(Ex, "MyApplication_CleanUp:openform.dispose")
                     End Try
+                    If OpenForms.Count >= CountBefore Then FormIndex += 1
                 End While
             Catch ex As Exception
                 '29121 Fix isn't handling specific errors at initialization time 18.2
