@@ -247,13 +247,15 @@ Partial Public Class Reports
                                 Row0(0) = "B"
                             End If
                             Row0(2) = Transactions.Funds(Column).Name
-                            Row0(3) = AsCurrencyBz(GrandTotals(Column, 3)) 'Received total
-                            Totals0(3) = Totals0(3) + GrandTotals(Column, 3)
-                            If RepType <> ReportTypes.CONTRIBS Then
-                                Row0(4) = AsCurrencyBz(GrandTotals(Column, 4)) 'Unpaid total
-                                Totals0(4) = Totals0(4) + GrandTotals(Column, 4)
-                                Row0(5) = AsCurrencyBz(GrandTotals(Column, 5)) 'Grand total
-                                Totals0(5) = Totals0(5) + GrandTotals(Column, 5)
+                            If Col11 >= 3 Then
+                                Row0(3) = AsCurrencyBz(GrandTotals(Column, 3)) 'Received total
+                                Totals0(3) = Totals0(3) + GrandTotals(Column, 3)
+                                If RepType <> ReportTypes.CONTRIBS Then
+                                    Row0(4) = AsCurrencyBz(GrandTotals(Column, 4)) 'Unpaid total
+                                    Totals0(4) = Totals0(4) + GrandTotals(Column, 4)
+                                    Row0(5) = AsCurrencyBz(GrandTotals(Column, 5)) 'Grand total
+                                    Totals0(5) = Totals0(5) + GrandTotals(Column, 5)
+                                End If
                             End If
                             Rows.Add(Row0)
                         End If
@@ -265,9 +267,9 @@ Partial Public Class Reports
                     Else
                         Row0(1) = "Grand Total"
                     End If
-                    Row0(3) = AsCurrencyBz(Totals0(3))   'Received total
+                    If Col11 >= 3 Then Row0(3) = AsCurrencyBz(Totals0(3))   'Received total
                     Select Case RepType
-                        Case ReportTypes.PLEDGES, ReportTypes.GIVING, ReportTypes.FUNDSTOTALS, ReportTypes.BELOWMIN, ReportTypes.PLEDGEEXEMPT, ReportTypes.DIDNOTRENEW, ReportTypes.OVERPAIDPLEDGES, ReportTypes.UNACKPLEDGES
+                        Case ReportTypes.PLEDGES, ReportTypes.GIVING, ReportTypes.FUNDSTOTALS, ReportTypes.BELOWMIN, ReportTypes.PLEDGEEXEMPT, ReportTypes.DIDNOTRENEW, ReportTypes.OVERPAIDPLEDGES, ReportTypes.UNACKPLEDGES, ReportTypes.UNPAIDPLEDGES
                             'All fields populated
                             Row0(4) = AsCurrencyBz(Totals0(4)) 'Unpaid total
                             Row0(5) = AsCurrencyBz(Totals0(5)) 'Grand total
@@ -544,10 +546,12 @@ Partial Public Class Reports
                 'Had activity in more than one fund:
                 Dim SubtotalRow(lastcol) As String
                 SubtotalRow(0) = "BI"
-                SubtotalRow(3) = AsCurrencyBz(FundTotal(3))   'Received total
-                If RepType <> ReportTypes.CONTRIBS Then
-                    SubtotalRow(4) = AsCurrencyBz(FundTotal(4)) 'Unpaid total
-                    SubtotalRow(5) = AsCurrencyBz(FundTotal(5)) 'Grand total
+                If lastcol >= 3 Then
+                    SubtotalRow(3) = AsCurrencyBz(FundTotal(3))   'Received total
+                    If RepType <> ReportTypes.CONTRIBS Then
+                        SubtotalRow(4) = AsCurrencyBz(FundTotal(4)) 'Unpaid total
+                        SubtotalRow(5) = AsCurrencyBz(FundTotal(5)) 'Grand total
+                    End If
                 End If
                 Rows.Add(SubtotalRow)
             End If
