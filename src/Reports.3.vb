@@ -43,7 +43,7 @@ Partial Public Class Reports
           Cells(4) = .AffiliationYear
           Cells(14) = .EmailAddress
         End With
-        If .Count = 2 Then
+        If .Count >= 2 Then
           With CType(.Item(2), objIndividual)
             Cells(5) = .TitleFirstName
             Cells(6) = .LastNameSuffix
