@@ -162,7 +162,7 @@ Partial Public Class Reports
       StatusBarManager.Maximum = Databases.Transactions.Count
       For Each Trans In Databases.Transactions.Records
          With Trans
-            If .IsFAILED Then
+            If .IsFAILED And (TaxDedOnly Or PledgeOnly Or SelectedFunds Or ByTransType <> 0) Then
                GoTo KickOut
             End If
             ' ALL, FEE and CONTRIBUTION apply no filter here.
