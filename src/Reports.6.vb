@@ -70,7 +70,7 @@ Partial Public Class Reports
             ' Whole days divided by 365.25, then truncated, gives completed years. For example,
             ' 2000 days / 365.25 = 5.48, which becomes 5 and falls in the 0 to 5 band. A start
             ' date in the future gives a negative value and is counted in no band.
-            membership_time = Int(DateDiff(DateInterval.Day, .StartedMembershipDate.Value, Now) / 365.25)
+            membership_time = If(.StartedMembershipDate.HasValue, Int(DateDiff(DateInterval.Day, .StartedMembershipDate.Value, Now) / 365.25), -1)
             ' Once truncated, the value is a whole number, so these bands leave no gaps for values
             ' of 0 and above.
             If membership_time >= 0 AndAlso membership_time <= 5 Then
