@@ -109,6 +109,7 @@ Partial Public Class Reports
                     Case Is > 25
                         temp = 9
                     Case Else
+                        temp = 1
                 End Select
 
                 ' Former members are counted in the row of the year they joined, so Total Joined
@@ -229,11 +230,11 @@ NextMemberRec:
         ReDim lineTotals2(TABLE_COLS2)
         lineTotals2(1) = "Totals"
         lineTotals2(2) = iYearsTotal
-        ' These column sums run over every row, without the START limit applied to Total Ended
+        ' These column sums run over the same rows as Total Ended, with the START limit applied
         ' above.
         For c = 1 To UBound(Yearly_MemberChanges, 2)
             n = 0
-            For r = 1 To UBound(Yearly_MemberChanges)
+            For r = 1 To min(UBound(Yearly_MemberChanges), NOW_YR - START + 1)
                 n += Yearly_MemberChanges(r, c)
             Next
             lineTotals2(c + 2) = n
