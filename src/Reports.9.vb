@@ -94,7 +94,7 @@ Partial Public Class Reports
       End If
 
       If UBound(arguments) > 1 Then
-         Totals = arguments(2)
+         toScreen = arguments(2)
       End If
 
       DataCols = 7S
