@@ -618,8 +618,12 @@ Public Class Print
 
                 .ShowDialog()
 
-                ' The result is the item selected when the dialog closes.
-                CurrentPrinter = .SelectList.SelectedItem.ToString
+                ' The result is the item selected when the dialog closes, else the checked item.
+                If .SelectList.SelectedItem IsNot Nothing Then
+                    CurrentPrinter = .SelectList.SelectedItem.ToString
+                ElseIf .SelectList.CheckedItems.Count > 0 Then
+                    CurrentPrinter = .SelectList.CheckedItems(0).ToString
+                End If
             End With
         End Using
 
@@ -678,8 +682,8 @@ Public Class ListViewDateComparer
         Dim ydate As Date? = Value.ToDate(CType(y, ListViewItem).SubItems(0).Text)
 
         ' null dates go to the top
-        If Not xdate.HasValue Then Return CInt(IIf(ydate.HasValue, 1, 0))
-        If Not ydate.HasValue Then Return CInt(IIf(xdate.HasValue, -1, 0))
+        If Not xdate.HasValue Then Return CInt(IIf(ydate.HasValue, -1, 0))
+        If Not ydate.HasValue Then Return CInt(IIf(xdate.HasValue, 1, 0))
 
         If CDate(xdate).Date < CDate(ydate).Date Then Return 1
         If CDate(xdate).Date > CDate(ydate).Date Then Return -1
