@@ -330,9 +330,9 @@ Public Class WindowEducation
     Private Sub EditScheduleButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditScheduleButton.Click
         Dim EditMode As Boolean = CBool(EditScheduleButton.Tag = "Edit")
         Using NewSchedBox As New formEditSchedule(ItemName.Text & CStr(IIf(EditMode = False, " (" & CategoriesList.Text & ")", String.Empty)), ThisSchedule, EditMode)
-            ' The schedule is saved at once only when nothing else is pending. Otherwise the edits
-            ' stay in ThisSchedule until the Save button is used.
-            If (NewSchedBox.ShowDialog() = Windows.Forms.DialogResult.OK) AndAlso (Not FormChanged) Then
+            ' The schedule is saved at once only when nothing else is pending and the class already
+            ' exists. Otherwise the edits stay in ThisSchedule until the Save button is used.
+            If (NewSchedBox.ShowDialog() = Windows.Forms.DialogResult.OK) AndAlso (Not FormChanged) AndAlso (Not NewItem) Then
                 StatusBarManager.Updating()
                 If (SaveSchedule()) Then DisplayItem()
                 StatusBarManager.Clear()
@@ -759,7 +759,7 @@ Public Class WindowEducation
                         Return
                     End If
                 End With
-                If (Archives.ShowDialog() = Windows.Forms.DialogResult.OK) Then
+                If (Archives.ShowDialog() = Windows.Forms.DialogResult.OK) AndAlso CanRestore Then
                     If (MsgBox("Restore?", MsgBoxStyle.DefaultButton2 Or MsgBoxStyle.YesNo Or MsgBoxStyle.Question, Archives.LookupList.SelectedItem.ToString) = MsgBoxResult.Yes) Then
                         ' RestoreItem clears the category, so the filter is switched to "ALL"
                         ' (index 0) for the restored class to show.
@@ -811,7 +811,7 @@ Public Class WindowEducation
         If (SaveButton.Visible) Then
             CheckAutoSave()
             If (Me.ItemChanged) Then
-                If AskToSaveChanges(ItemsList.SelectedItem.ToString) Then
+                If AskToSaveChanges(If(ItemsList.SelectedItem Is Nothing, ItemName.Text, ItemsList.SelectedItem.ToString)) Then
                     OKforNext = SaveItem()
                 Else
                     QuickEscape = True
