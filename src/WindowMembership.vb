@@ -665,7 +665,7 @@ Abort:
                         Exit Sub
                     End If
                 End With
-                If .ShowDialog() <> DialogResult.OK Then Exit Sub
+                If .ShowDialog() <> DialogResult.OK OrElse Not CanRestore Then Exit Sub
                 If MsgBox("Restore?",
                           YesNo Or Question Or DefaultButton2,
                          .LookupList.SelectedItem.ToString()) <> Microsoft.VisualBasic.MsgBoxResult.Yes Then Exit Sub
