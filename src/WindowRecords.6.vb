@@ -650,8 +650,9 @@ Partial Public Class WindowRecords
                 With ContribsSummary.Items
                     For Each SummaryFund As objFund In Databases.Transactions.Funds
                         FundID = CInt(SummaryFund.ID)
-                        ' A fund is listed when it has a nonzero total or an exemption mark.
-                        If Reports.FundTotals(FundID, 0) <> 0 Or Reports.FundTotals(FundID, 10) <> 0 Then
+                        ' A fund is listed when it has a row in the totals and a nonzero total or an
+                        ' exemption mark.
+                        If FundID <= Databases.Transactions.Funds.Count AndAlso (Reports.FundTotals(FundID, 0) <> 0 Or Reports.FundTotals(FundID, 10) <> 0) Then
                             With .Add("")
                                 .Tag = SummaryFund.ID
                                 With .SubItems
