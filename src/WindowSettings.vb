@@ -211,7 +211,7 @@ Public Class WindowSettings
         CCUsername.Enabled = Enabled
         CCPassword.Enabled = Enabled
         CCAPIKey.Enabled = Enabled
-        CCDefaultList.Enabled = Enabled
+        CCDefaultList.Enabled = Enabled AndAlso ConstantContactInterface.Available
         ' Reset last because assigning the credential boxes above raises CCInfo_Changed.
         ConstantContactAccountInfoChanged = False
 
