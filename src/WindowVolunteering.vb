@@ -493,7 +493,7 @@ Public Class WindowVolunteering
                             Exit Sub
                         End If
                     End With
-                    If .ShowDialog = Windows.Forms.DialogResult.OK Then
+                    If .ShowDialog = Windows.Forms.DialogResult.OK AndAlso CanRestore Then
                         If MsgBox("Restore?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, .LookupList.SelectedItem.ToString) = MsgBoxResult.Yes Then
                             Me.RestoreItem(.LookupList.SelectedItem)
                             Me.ReorderedItems = True
