@@ -396,7 +396,7 @@ Public Class DatabaseInstance
         ' Marks the cache current at this version without rereading the records, so an existing
         ' cached list is kept on the next access.
         LoadedVersion = GWorksheet.LocalVersion
-        Loaded = True 'We are considering these values latest version so prevent reload of these values
+        Loaded = (pRecords IsNot Nothing) 'We are considering these values latest version so prevent reload of these values
         Return GWorksheet.ReadColumn(col)
     End Function
 
@@ -407,7 +407,7 @@ Public Class DatabaseInstance
     'Single cell values
     Public Function ReadCell(row As UInteger, col As UInteger) As String
         LoadedVersion = GWorksheet.LocalVersion
-        Loaded = True 'We are considering these values latest version so prevent reload of these values
+        Loaded = (pRecords IsNot Nothing) 'We are considering these values latest version so prevent reload of these values
         Return GWorksheet.ReadCell(row, col)
 
     End Function
