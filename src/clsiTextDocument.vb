@@ -392,6 +392,7 @@ Public Class objPdfDocument
             ' When KeepLinesTogether is True this Go only simulates, measuring whether the block
             ' fits without drawing anything.
             Dim Status As Integer = .Go(KeepLinesTogether)
+            Do
             'check if not enough room in this column and if so, goto next one
             If ColumnText.HasMoreText(Status) Then 'we are not done putting this text block into columns
                 ColumnNumber += 1
@@ -409,7 +410,7 @@ Public Class objPdfDocument
 
                 ' Go consumed what fit, so this continues with the remaining lines in the new
                 ' column.
-                If Not KeepLinesTogether Then Status = .Go(False) 'make 2nd attempt at adding the textblock to the columns
+                If Not KeepLinesTogether Then Status = .Go(False) 'make another attempt at adding the textblock to the columns
             End If
 
             If KeepLinesTogether Then
@@ -417,8 +418,11 @@ Public Class objPdfDocument
                 ' before the real write.
                 .YLine = LastYLine
                 .SetText(PDFcolumntextblock)
-                .Go(False)
+                Status = .Go(False)
+                ' Any text left after the real write continues in the following columns.
+                KeepLinesTogether = False
             End If
+            Loop While ColumnText.HasMoreText(Status)
         End With
     End Sub
 
