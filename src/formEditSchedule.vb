@@ -76,8 +76,8 @@ Public Class formEditSchedule
     End Sub
 
     Private Sub DatesList_Click(sender As Object, e As EventArgs) Handles DatesList.Click
-        RemoveButton.Enabled = DatesList.SelectedIndex > 0
-        RestoreButton.Enabled = DatesList.SelectedIndex > 0
+        RemoveButton.Enabled = DatesList.SelectedIndex >= 0
+        RestoreButton.Enabled = DatesList.SelectedIndex >= 0
     End Sub
 
     Private Sub DisplaySchedule()
