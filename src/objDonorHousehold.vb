@@ -381,19 +381,23 @@ Public Class objHousehold
                             ' two are used.
                             RecordName = ind1.ShortName & "/" & ind2.ShortName
                         Else
-                            Dim ind1 As objIndividual = .Item(1)
+                            Dim ind1 As objIndividual = If(.Count > 0, .Item(1), Congregants.Item(1))
                             RecordName = ind1.ShortName
                         End If
                     End With
 
                 Else
-                    ' The stored lookup name must contain a comma before any "&". Example: "SMITH,
+                    ' Without a comma before any "&", that first part is used as it is. Example: "SMITH,
                     ' John & Mary" gives "J.SMITH/M.SMITH", and the second person reuses the first
                     ' last name when their part has no comma.
                     Dim temp() As String = Split(pOrigLookupName, "&")
                     Dim name1() As String = Split(temp(0), ",")
                     Dim LName As String = name1(0)
-                    RecordName = Left(name1(1).Trim, 1) & "." & LName
+                    If name1.Length > 1 Then
+                        RecordName = Left(name1(1).Trim, 1) & "." & LName
+                    Else
+                        RecordName = LName
+                    End If
 
                     If temp.Length > 1 Then
                         Dim name2() As String = Split(temp(1), ",")
