@@ -374,7 +374,7 @@ Partial Public Class objIndividual
          ' Non-children sort primary first ("1" before "2"), then household names, then the InStr
          ' result, then last and first name. Children skip the prefix and sort by name alone.
          Return IIf(IsPrimary, "1", "2").ToString & IIf(IsHouseholdName, "1", "2").ToString &
-                 InStr(AffiliationType, Databases.Households.AffiliationTypesOrderedList) & LastName & "," & FirstName
+                 InStr(Databases.Households.AffiliationTypesOrderedList, AffiliationType) & LastName & "," & FirstName
       End Get
    End Property
 
