@@ -20,6 +20,7 @@ Public Class objSchedule
     Private origEndDate As Date?
     Private origIncluded As BitArray
     Private origSessions As Integer
+    Private origPSessions As Integer
 
     Public Sub New()
         'Load default values and refresh original values.
@@ -216,6 +217,7 @@ Public Class objSchedule
         origIncluded = pIncluded.Clone
         ' Uses the property, so for dated frequencies the snapshot holds the included-date count.
         origSessions = Sessions
+        origPSessions = pSessions
     End Sub
     Public Sub Reset()
         'Reset current values to original values.
@@ -223,9 +225,9 @@ Public Class objSchedule
         pStartDate = origStartDate
         pEndDate = origEndDate
         pIncluded = origIncluded.Clone
-        ' Goes through the setter, so pSessions receives the saved Sessions value, which is a date
-        ' count for dated frequencies.
-        Sessions = origSessions
+        ' Restores the stored field, not the Sessions property, which is a date count for dated
+        ' frequencies.
+        pSessions = origPSessions
     End Sub
     Public Function Copy() As objSchedule
         'Create copy of entity.
