@@ -41,7 +41,7 @@ Public Class objTransaction
         Return 1
       End If
     ElseIf (OtherTrans.TransDate Is Nothing) Then
-      Return Nothing
+      Return -1
     Else
       ' Negating reverses the order. For 1 Jan against 5 Jan, the date compare gives -1 and this
       ' returns 1, so the later date comes first.
