@@ -152,6 +152,10 @@ Public Class DocumentTests
     <Fact>
     Public Sub MembershipStatisticsReport()
         Seed()
+        ' A former member who joined in 2019, with no end date recorded.
+        TestDatabase.AddRows("RECORDS", "Individuals",
+            Row("RECORDS", "Individuals", "status=I", "id=5", "firstname=Pat", "lastname=Gray", "affiliationtype=M",
+                "affiliationyear=2019", "endedmembershipreason=Moved"))
         Using driver As New DialogDriver
             Assert.True(TestDatabase.SignIn(driver), String.Join(" | ", driver.Messages))
             Dim shown = ViewedDocuments(driver)
@@ -160,7 +164,15 @@ Public Class DocumentTests
             Assert.Equal(1, shown.Count)
             Assert.Contains("2020 2 2", shown(0))
             Assert.Contains("2023 1 1", shown(0))
-            Assert.Contains("Totals 3 3", shown(0))
+            ' The former member without an end date counts as ended within a year, and in 2005 by reason.
+            Assert.Contains("2019 1 - 1", shown(0))
+            Assert.Contains("Totals 4 3 1", shown(0))
+            Assert.Contains("2005 1 - - 1", shown(0))
+            ' Members with no start date recorded are counted in no membership band.
+            Reports.Create(New ToolStripMenuItem(Reports.CONGREGATION_DEMOGRAPHICS) With {.Tag = "Membership"}, EventArgs.Empty)
+            Assert.Equal(2, shown.Count)
+            Assert.Contains("Membership 0 to 5 years 0 ", shown(1))
+            Assert.Contains("No age specified 3 ", shown(1))
         End Using
     End Sub
 
