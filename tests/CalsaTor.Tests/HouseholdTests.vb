@@ -263,6 +263,10 @@ Public Class HouseholdTests
     Public Sub MemberAffiliationChangeAndRemovals()
         SeedHouseholds()
         Seed("RECORDS", "AffiliationTypes", "status=A", "id=F", "name=Friend", "order=1")
+        ' Mary is both a member and the leader of one group.
+        Seed("RECORDS", "Groups", "status=A", "id=1", "name=Choir", "order=1")
+        Seed("RECORDS", "Assignments", "status=A", "personid=2", "activityid=1", "type=1", "startdate=1/1/2020")
+        Seed("RECORDS", "Assignments", "status=A", "personid=2", "activityid=1", "type=2", "startdate=1/1/2020")
         Using driver As New DialogDriver
             SignIn(driver)
             Using main As New WindowMain
@@ -289,6 +293,7 @@ Public Class HouseholdTests
         Assert.Equal({"D", "Deceased", "Deceased", ""},
                      {Person("Mary")("status"), Person("Mary")("removedreason"), Person("Mary")("endedmembershipreason"), Person("Mary")("primary")})
         Assert.Equal({"D", "Deleted"}, {Person("Tim")("status"), Person("Tim")("removedreason")})
+        Assert.Equal({Today, Today}, Rows("RECORDS", "Assignments").Select(Function(a) a("enddate")))
         Assert.Equal("SMITH, John", Rows("RECORDS", "Households").Single(Function(h) h("recordid") = "Smith-J")("lookupname"))
     End Sub
 
