@@ -553,6 +553,8 @@ Public Class WindowJobTests
                                                         Click(f.AddButton)
                                                         f.UserIDName.Text = "temp"
                                                         f.SaveButton.PerformClick()
+                                                        ' An unsaved edit of the user being removed is dropped with it.
+                                                        f.UserRealName.Text = "Temp"
                                                         Click(f.RemoveButton)
                                                         f.CloseButton.PerformClick()
                                                     End Sub)
@@ -562,6 +564,7 @@ Public Class WindowJobTests
             ' Each new or reset password is shown (no e-mail set up); the last reset one is stored, to be changed at sign-in.
             Dim shown = driver.Messages.Where(Function(m) m.StartsWith("Temporary password: ")).ToList()
             Assert.Equal(3, shown.Count)
+            Assert.Equal("PERMANENTLY remove this database user?", driver.Messages.Last())
             Assert.Equal({"admin", "clerk"}, Column("SETTINGS", "Users", "username"))
             Assert.Equal(Encryption.EncryptPassword(shown(1).Substring(20), "clerk"), Column("SETTINGS", "Users", "password")(1))
             Assert.Equal({"", "Y"}, Column("SETTINGS", "Users", "reset"))
