@@ -116,6 +116,17 @@ Public Class WindowJobTests
             Assert.Equal({"A", "A"}, Column("RECORDS", "Groups", "status"))
             Assert.Equal({"2", "1"}, Column("RECORDS", "Groups", "order"))
             Assert.Equal({"Hikers", "Choir"}, w.ItemsList.Items.Cast(Of Object).Select(Function(i) i.ToString()))
+            ' A user who may only view the groups sees the archive and restores nothing from it.
+            Click(w.RemoveButton)
+            w.Close()
+            TestDatabase.AddRows("SETTINGS", "Users", "1/1/2025,admin,1/1/2025,admin,viewer," & Encryption.EncryptPassword("pw", "viewer") &
+                                 ",,viewer,,802" & New String(","c, 15))
+            Assert.True(TestDatabase.SignIn(driver, "viewer", "pw"), String.Join(" | ", driver.Messages))
+            w = Open(Of WindowMembership)("ItemsPage")
+            Dim asked = driver.Messages.Count
+            w.ArchivesButton.PerformClick()
+            Assert.Equal({"I", "A"}, Column("RECORDS", "Groups", "status"))
+            Assert.Equal(asked, driver.Messages.Count)
             w.Close()
         End Using
     End Sub
