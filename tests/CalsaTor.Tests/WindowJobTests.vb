@@ -261,6 +261,12 @@ Public Class WindowJobTests
             TestDatabase.Reset()
             SignIn(driver)
             Dim w = Open(Of WindowEducation)("ItemsPage")
+            ' The first class is given its schedule before its name; the schedule waits for the class to be saved.
+            OnDialog(Of formEditSchedule)(driver, Sub(f)
+                                                       f.Frequency.SelectedIndex = ScheduleFrequencies.Weekly
+                                                       f.DoneButton.PerformClick()
+                                                   End Sub)
+            Click(w.EditScheduleButton)
             w.ItemName.Text = "x" : w.ItemName.Text = ""
             w.SaveButton.PerformClick()
             Assert.Equal({"Please enter a value"}, driver.Messages)
@@ -285,7 +291,7 @@ Public Class WindowJobTests
             Assert.Equal({"3"}, Column("RECORDS", "ClassCategories", "frequency"))
             w.CategoriesList.SelectedIndex = 1 : w.SaveButton.PerformClick()
             Assert.Equal({"", "1"}, Column("RECORDS", "Classes", "categoryid"))
-            Assert.Equal({"0", "3"}, Column("RECORDS", "Classes", "frequency"))
+            Assert.Equal({"3", "3"}, Column("RECORDS", "Classes", "frequency"))
             w.Close()
         End Using
     End Sub
