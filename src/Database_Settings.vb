@@ -346,7 +346,7 @@ Public Class Database_Settings : Implements IDisposable
     ''' <returns>False if the data is locked by someone else already (and we don't want to lock it)</returns>
     Public Function DataLock(ByVal DataElement As DataElements, ByVal caption As String) As Boolean
 
-        ' Overriding someone else's lock requires UserAccess(9). Without it the user is told of
+        ' Overriding someone else's lock requires UserAccess(UserAccessTypes.ADMIN). Without it the user is told of
         ' the lock and False is returned.
         Dim LockName As String
         DataLock = False
@@ -357,7 +357,7 @@ Public Class Database_Settings : Implements IDisposable
         'If the lock is not set, take it; otherwise ask the user whether to override it, if allowed.
         If Check.IsBlank(LockName) Then
             DataLock = True
-        ElseIf Database_MANAGER.UserAccess(9) Then
+        ElseIf Database_MANAGER.UserAccess(UserAccessTypes.ADMIN) Then
             If MsgBox("This data is currently being accessed by another user." & vbCr & "You can view but not make changes at this time." & vbCr & "Do you want to override this lock?", MsgBoxStyle.YesNo, caption) = MsgBoxResult.Yes Then
                 DataLock = True
             End If

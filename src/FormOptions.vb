@@ -45,8 +45,8 @@ Public Class FormOptions
 	End Sub
 
     Private Sub FormOptions_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' Users for whom UserAccess(9) is false never see the email option.
-        If Not Database_MANAGER.UserAccess(9) Then SendEmail.Visible = False
+        ' Users for whom UserAccess(UserAccessTypes.ADMIN) is false never see the email option.
+        If Not Database_MANAGER.UserAccess(UserAccessTypes.ADMIN) Then SendEmail.Visible = False
         IncludeBCC.Visible = False
 
         InitialFirstDate = Format(Databases.Settings.Financial.DefaultEarliestDate, "MM/dd/yyyy")

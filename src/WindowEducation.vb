@@ -14,7 +14,7 @@ Public Class WindowEducation
 
         ' Without access level 4, editing controls are hidden or disabled, the Administration tab
         ' is removed, and Archives opens only to view.
-        If UserAccess(4) Then
+        If UserAccess(UserAccessTypes.EDIT_RE) Then
             With AdminList.Items
                 .Add("RE Email Lists", Nothing, AddressOf EmailLists.CreateREBulk)
                 .Add("Advance Grade Levels", Nothing, AddressOf DataMaintenance.RE)

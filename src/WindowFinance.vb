@@ -13,7 +13,7 @@ Public Class WindowFinance
 
         ' The window opens only with right 5. Without right 6, the Administration tab is removed
         ' and no deposit or pledge acknowledgement can be made.
-        If UserAccess(6) Then
+        If UserAccess(UserAccessTypes.EDIT_TRANSACTIONS) Then
             With AdminList.Items
                 .Add("Manage Automatic Payments", Nothing, AddressOf ManageAutomaticPayments)
                 .Add("Edit Funds", Nothing, AddressOf EditFunds)
@@ -80,7 +80,7 @@ Public Class WindowFinance
             With .Add("DEPOSITS")
                 .Font = New System.Drawing.Font(.Font, FontStyle.Bold)
             End With
-            If UserAccess(6) Then
+            If UserAccess(UserAccessTypes.EDIT_TRANSACTIONS) Then
                 .Add("Make Deposit", Nothing, AddressOf MakeDeposit)
             End If
             ' The deposit documents ask which deposit before Reports.Create is called.
@@ -96,7 +96,7 @@ Public Class WindowFinance
             With .Add("STATEMENTS")
                 .Font = New System.Drawing.Font(.Font, FontStyle.Bold)
             End With
-            If UserAccess(6) Then
+            If UserAccess(UserAccessTypes.EDIT_TRANSACTIONS) Then
                 .Add(Statements.PLEDGEACK, Nothing, AddressOf Statements.Create)
             End If
             .Add(Statements.PLEDGE, Nothing, AddressOf Statements.Create)

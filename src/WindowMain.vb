@@ -21,15 +21,15 @@ Partial Public Class WindowMain
 
         Dim MenuItems As ToolStripItemCollection = Me.MenuBar.Items
         MenuItems.Add("Households", Nothing, AddressOf Me.ShowHouseholds)
-        ' Organizations and Finance appear only when UserAccess(5) is true, so the menu positions
+        ' Organizations and Finance appear only when UserAccess(UserAccessTypes.VIEW_TRANSACTIONS) is true, so the menu positions
         ' of later items vary.
-        If UserAccess(5) Then
+        If UserAccess(UserAccessTypes.VIEW_TRANSACTIONS) Then
             MenuItems.Add("Organizations", Nothing, AddressOf Me.ShowOrganizations)
         End If
         MenuItems.Add("Membership", Nothing, AddressOf Me.ShowMembership)
         MenuItems.Add("Education", Nothing, AddressOf Me.ShowEducation)
         MenuItems.Add("Volunteering", Nothing, AddressOf Me.ShowVolunteering)
-        If UserAccess(5) Then
+        If UserAccess(UserAccessTypes.VIEW_TRANSACTIONS) Then
             MenuItems.Add("Finance", Nothing, AddressOf Me.ShowFinance)
         End If
         MenuItems.Add("Settings", Nothing, AddressOf Me.ShowSettings)
@@ -91,7 +91,7 @@ Partial Public Class WindowMain
         StatusBarManager.Moment()
 
         ' Check for automatic payments at most once an hour.
-        If UserAccess(6) Then
+        If UserAccess(UserAccessTypes.EDIT_TRANSACTIONS) Then
             With Settings
                 ' Nothing means no check has run yet. DateDiff counts minute boundaries crossed,
                 ' so 60 or more is treated as an hour.

@@ -69,7 +69,7 @@ Partial Public Class WindowRecords
                                                 Databases.Households.Classes, _
                                                 AssignmentTypes.STUDENT, _
                                                 ThisCongregant, _
-                                                UserAccess(1) Or UserAccess(4))
+                                                UserAccess(UserAccessTypes.VIEW_HOUSEHOLDS) Or UserAccess(UserAccessTypes.EDIT_RE))
                 ' The status is cleared before the modal dialog so it does not stay shown while
                 ' the dialog is open.
                 StatusBarManager.Clear()
@@ -92,7 +92,7 @@ Partial Public Class WindowRecords
                                                         AllLists, _
                                                         SubscribedLists, _
                                                         ThisCongregant, _
-                                                        UserAccess(3) Or UserAccess(4))
+                                                        UserAccess(UserAccessTypes.EDIT_MEMBERSHIP) Or UserAccess(UserAccessTypes.EDIT_RE))
                         ' The status is cleared before the modal dialog so it does not stay shown
                         ' while the dialog is open.
                         StatusBarManager.Clear()
@@ -240,8 +240,8 @@ Partial Public Class WindowRecords
 
     Private Sub AssociatedHousehold_DropDown(ByVal sender As Object, ByVal e As EventArgs) _
             Handles AssociatedHousehold.DropDown
-        ' Without UserAccess(3) or UserAccess(4), the list keeps only its current entry.
-        If UserAccess(3) Or UserAccess(4) Then
+        ' Without UserAccess(UserAccessTypes.EDIT_MEMBERSHIP) or UserAccess(UserAccessTypes.EDIT_RE), the list keeps only its current entry.
+        If UserAccess(UserAccessTypes.EDIT_MEMBERSHIP) Or UserAccess(UserAccessTypes.EDIT_RE) Then
             With AssociatedHousehold
                 With .Items
                     .Clear()
@@ -310,14 +310,14 @@ Partial Public Class WindowRecords
 
     Private Sub ChildClassList(ByVal sender As Object, ByVal e As EventArgs)
         If CheckSave(True) Then
-            ' This passes only UserAccess(4), where CongClassList also accepts UserAccess(1).
+            ' This passes only UserAccess(UserAccessTypes.EDIT_RE), where CongClassList also accepts UserAccess(UserAccessTypes.VIEW_HOUSEHOLDS).
             Using ListForm As New FormChecklist(CheckListStartupPosition, _
                                                 "RE Classes", _
                                                 Databases.Households.ClassCategories, _
                                                 Databases.Households.Classes, _
                                                 AssignmentTypes.STUDENT, _
                                                 ThisChild, _
-                                                UserAccess(4))
+                                                UserAccess(UserAccessTypes.EDIT_RE))
                 'if something changed
                 If ListForm.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     'reset the household whether it changed or not
@@ -717,9 +717,9 @@ Partial Public Class WindowRecords
             AutoPayButton.Enabled = True
             If HasAutoPay Then
                 AutoPayMessage.Text = CStr("Automatic Payment " & IIf(IsAutoPayActive, "is Active", "has Expired"))
-            ElseIf Not UserAccess(6) Then
+            ElseIf Not UserAccess(UserAccessTypes.EDIT_TRANSACTIONS) Then
                 ' When there are no automatic payments, the button stays enabled only for
-                ' UserAccess(6).
+                ' UserAccess(UserAccessTypes.EDIT_TRANSACTIONS).
                 AutoPayButton.Enabled = False
             End If
         End If

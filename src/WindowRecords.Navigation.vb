@@ -20,9 +20,9 @@ Partial Public Class WindowRecords
         ' For use when data has been loaded into the databases.
 
         ' don't display tabs available only to limited group
-        ShowOrganizationPage = Database_MANAGER.UserAccess(5)
+        ShowOrganizationPage = Database_MANAGER.UserAccess(UserAccessTypes.VIEW_TRANSACTIONS)
         ' Both pages depend on the same right, 5.
-        ShowContributionsPage = Database_MANAGER.UserAccess(5)
+        ShowContributionsPage = Database_MANAGER.UserAccess(UserAccessTypes.VIEW_TRANSACTIONS)
 
         ' initialize selected record data
         ChildPanel.Location = CongregantPanel.Location
@@ -30,47 +30,47 @@ Partial Public Class WindowRecords
         ' ---------------------------------------- SET UP USER ACCESS LIMITATIONS -------------------------------------------
 
         ' Disable new record function for limited roles
-        NewRecordButton.Visible = Database_MANAGER.UserAccess(2)
+        NewRecordButton.Visible = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_GENERAL)
         ' Disable remove record function  for limited roles
-        RemoveRecordButton.Visible = Database_MANAGER.UserAccess(3)
+        RemoveRecordButton.Visible = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_MEMBERSHIP)
         ' Restore permission
-        CanRestore = Database_MANAGER.UserAccess(3)
+        CanRestore = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_MEMBERSHIP)
 
         ' Disable update functions for limited roles
-        HH_SaveButton.Visible = Database_MANAGER.UserAccess(2)
+        HH_SaveButton.Visible = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_GENERAL)
         ' Disable Add congregant function for limited roles
-        AddCongregantButton.Visible = Database_MANAGER.UserAccess(2)
+        AddCongregantButton.Visible = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_GENERAL)
         ' Disable Move Congregant function for limited roles
-        MoveCongregantButton.Visible = Database_MANAGER.UserAccess(3)
+        MoveCongregantButton.Visible = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_MEMBERSHIP)
 
         ' Disable Add Child function for limited roles
-        AddChildButton.Visible = Database_MANAGER.UserAccess(2)
+        AddChildButton.Visible = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_GENERAL)
         ' Disable Move Child function for limited roles
-        MoveChildButton.Visible = Database_MANAGER.UserAccess(3) Or Database_MANAGER.UserAccess(4)
+        MoveChildButton.Visible = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_MEMBERSHIP) Or Database_MANAGER.UserAccess(UserAccessTypes.EDIT_RE)
 
         ' Disable Permanently removing Congregant for limited roles
-        DeleteCongregantButton.Visible = Database_MANAGER.UserAccess(3)
+        DeleteCongregantButton.Visible = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_MEMBERSHIP)
         ' Disable Permanently removing Child for limited roles
-        DeleteChildButton.Visible = Database_MANAGER.UserAccess(3) Or Database_MANAGER.UserAccess(4)
+        DeleteChildButton.Visible = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_MEMBERSHIP) Or Database_MANAGER.UserAccess(UserAccessTypes.EDIT_RE)
 
         ' Only limited roles can change paper statement options
-        PaperStatements.Enabled = Database_MANAGER.UserAccess(3)
-        PaperNewsletter.Enabled = Database_MANAGER.UserAccess(3)
+        PaperStatements.Enabled = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_MEMBERSHIP)
+        PaperNewsletter.Enabled = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_MEMBERSHIP)
 
         ' Only limited roles can change the following values
-        AffirmedDate.ReadOnly = Not Database_MANAGER.UserAccess(3)
-        FirstVisitDate.ReadOnly = Not Database_MANAGER.UserAccess(3)
-        ContactedDate.ReadOnly = Not Database_MANAGER.UserAccess(3)
-        ContactedBy.ReadOnly = Not Database_MANAGER.UserAccess(3)
-        SignedBook.ReadOnly = Not Database_MANAGER.UserAccess(3)
+        AffirmedDate.ReadOnly = Not Database_MANAGER.UserAccess(UserAccessTypes.EDIT_MEMBERSHIP)
+        FirstVisitDate.ReadOnly = Not Database_MANAGER.UserAccess(UserAccessTypes.EDIT_MEMBERSHIP)
+        ContactedDate.ReadOnly = Not Database_MANAGER.UserAccess(UserAccessTypes.EDIT_MEMBERSHIP)
+        ContactedBy.ReadOnly = Not Database_MANAGER.UserAccess(UserAccessTypes.EDIT_MEMBERSHIP)
+        SignedBook.ReadOnly = Not Database_MANAGER.UserAccess(UserAccessTypes.EDIT_MEMBERSHIP)
 
         ' Only limited roles can change RE Data
-        UUCourse.Enabled = Database_MANAGER.UserAccess(3) Or Database_MANAGER.UserAccess(4)
-        COAProgram.Enabled = Database_MANAGER.UserAccess(3) Or Database_MANAGER.UserAccess(4)
+        UUCourse.Enabled = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_MEMBERSHIP) Or Database_MANAGER.UserAccess(UserAccessTypes.EDIT_RE)
+        COAProgram.Enabled = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_MEMBERSHIP) Or Database_MANAGER.UserAccess(UserAccessTypes.EDIT_RE)
 
         ' Only Religious Ed can change RE Data
-        REContact.Enabled = Database_MANAGER.UserAccess(4)
-        REPickup.Enabled = Database_MANAGER.UserAccess(4)
+        REContact.Enabled = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_RE)
+        REPickup.Enabled = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_RE)
 
         SetupLists()
 
@@ -123,12 +123,12 @@ Partial Public Class WindowRecords
                                               "**"})
 
         ' only Religious Ed can change RE Data
-        StartYear.ReadOnly = Not Database_MANAGER.UserAccess(4)
-        COAYear.ReadOnly = Not Database_MANAGER.UserAccess(4)
-        OWLYear1.ReadOnly = Not Database_MANAGER.UserAccess(4)
-        OWLYear2.ReadOnly = Not Database_MANAGER.UserAccess(4)
-        OWLYear3.ReadOnly = Not Database_MANAGER.UserAccess(4)
-        OWLYear4.ReadOnly = Not Database_MANAGER.UserAccess(4)
+        StartYear.ReadOnly = Not Database_MANAGER.UserAccess(UserAccessTypes.EDIT_RE)
+        COAYear.ReadOnly = Not Database_MANAGER.UserAccess(UserAccessTypes.EDIT_RE)
+        OWLYear1.ReadOnly = Not Database_MANAGER.UserAccess(UserAccessTypes.EDIT_RE)
+        OWLYear2.ReadOnly = Not Database_MANAGER.UserAccess(UserAccessTypes.EDIT_RE)
+        OWLYear3.ReadOnly = Not Database_MANAGER.UserAccess(UserAccessTypes.EDIT_RE)
+        OWLYear4.ReadOnly = Not Database_MANAGER.UserAccess(UserAccessTypes.EDIT_RE)
 
         '---------------------------------- CREATE POPUP MENUS ------------------------------------------'
 
@@ -142,7 +142,7 @@ Partial Public Class WindowRecords
         With HouseholdStatementDropDownList.DropDownItems
             ' Pledge Acknowledgement is offered only with right 6; every statement item uses the
             ' same click handler.
-            If Database_MANAGER.UserAccess(6) Then
+            If Database_MANAGER.UserAccess(UserAccessTypes.EDIT_TRANSACTIONS) Then
                 .Add("Pledge Acknowledgement", Nothing, AddressOf CreateStatement_Click)
             End If
             .Add("Pledge", Nothing, AddressOf CreateStatement_Click)
@@ -153,7 +153,7 @@ Partial Public Class WindowRecords
 
         ' Organization controls are set up only for users allowed to see that page.
         If ShowOrganizationPage Then
-            ORG_SaveButton.Visible = Database_MANAGER.UserAccess(2)
+            ORG_SaveButton.Visible = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_GENERAL)
 
             OrgType.DataSource = Database_Organizations.OrganizationTypeNames
 
@@ -170,9 +170,9 @@ Partial Public Class WindowRecords
         If ShowContributionsPage Then
 
             ' disable contribution buttons for permissions
-            ContribButton.Visible = Database_MANAGER.UserAccess(6)
-            PledgeButton.Visible = Database_MANAGER.UserAccess(6)
-            ReassignTransactionsButton.Visible = Database_MANAGER.UserAccess(6)
+            ContribButton.Visible = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_TRANSACTIONS)
+            PledgeButton.Visible = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_TRANSACTIONS)
+            ReassignTransactionsButton.Visible = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_TRANSACTIONS)
 
 
             ' Contribution messages start empty until a record is displayed.
@@ -660,7 +660,7 @@ Partial Public Class WindowRecords
                 ShowRecordTabPage(HouseholdPage)
                 SelectDonorLabel.Visible = True
                 SelectDonor.Visible = True
-                ReassignTransactionsButton.Visible = Database_MANAGER.UserAccess(6)
+                ReassignTransactionsButton.Visible = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_TRANSACTIONS)
                 HouseholdStatementDropDownList.Visible = True
                 OrganizationStatementDropDownList.Visible = False
                 PledgeButton.Enabled = True
@@ -677,7 +677,7 @@ Partial Public Class WindowRecords
                 PledgeButton.Enabled = False
                 AutoPayButton.Visible = False
                 ' For organizations the statement separator is shown only to users with right 6.
-                C_StatementSeparator.Visible = Database_MANAGER.UserAccess(6)
+                C_StatementSeparator.Visible = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_TRANSACTIONS)
         End Select
 
         ' Must follow ShowRecordTabPage, which sets the CurrentPage that SetRecordMenu switches
@@ -691,20 +691,20 @@ Partial Public Class WindowRecords
         ' set the record menu according to the current page
         Select Case CurrentPage.Name
             Case HouseholdPage.Name
-                RecordMenuSeparator1.Visible = Database_MANAGER.UserAccess(2)
-                NewRecordButton.Visible = Database_MANAGER.UserAccess(2)
-                RemoveRecordButton.Visible = Database_MANAGER.UserAccess(3)
+                RecordMenuSeparator1.Visible = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_GENERAL)
+                NewRecordButton.Visible = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_GENERAL)
+                RemoveRecordButton.Visible = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_MEMBERSHIP)
                 RecordMenuSeparator2.Visible = True
                 ArchivesButton.Visible = True
-                CanRestore = Database_MANAGER.UserAccess(3)
+                CanRestore = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_MEMBERSHIP)
             Case OrganizationPage.Name
-                RecordMenuSeparator1.Visible = Database_MANAGER.UserAccess(2)
-                NewRecordButton.Visible = Database_MANAGER.UserAccess(2)
+                RecordMenuSeparator1.Visible = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_GENERAL)
+                NewRecordButton.Visible = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_GENERAL)
                 ' Organizations need right 6 to remove or restore, households right 3.
-                RemoveRecordButton.Visible = Database_MANAGER.UserAccess(6)
+                RemoveRecordButton.Visible = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_TRANSACTIONS)
                 RecordMenuSeparator2.Visible = True
                 ArchivesButton.Visible = True
-                CanRestore = Database_MANAGER.UserAccess(6)
+                CanRestore = Database_MANAGER.UserAccess(UserAccessTypes.EDIT_TRANSACTIONS)
             ' CanRestore is not changed here; it keeps the value from the last record page, but
             ' Archives is hidden on this page.
             Case ContributionsPage.Name

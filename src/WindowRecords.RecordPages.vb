@@ -31,9 +31,9 @@ Partial Public Class WindowRecords
         End With
       End If
 
-      ' Only when UserAccess(2) holds are the email lists rebuilt. The flag is then cleared so the
+      ' Only when UserAccess(UserAccessTypes.EDIT_GENERAL) holds are the email lists rebuilt. The flag is then cleared so the
       ' rebuild runs once per change.
-      If Database_MANAGER.UserAccess(2) And Databases.Settings.CongregantEmailChanged Then
+      If Database_MANAGER.UserAccess(UserAccessTypes.EDIT_GENERAL) And Databases.Settings.CongregantEmailChanged Then
         EmailLists.Create(True)
         Databases.Settings.CongregantEmailChanged = False
       End If
@@ -497,7 +497,7 @@ Partial Public Class WindowRecords
     ' Index 0 is always the current name, and reloading the list selects it. The > 0 test keeps
     ' that reload from prompting. Access is checked before any pending save is offered.
     If HouseholdName.SelectedIndex > 0 AndAlso
-       Database_MANAGER.UserAccess(2) AndAlso
+       Database_MANAGER.UserAccess(UserAccessTypes.EDIT_GENERAL) AndAlso
        CheckSave() AndAlso
        MsgBox("Change to " & HouseholdName.SelectedItem.ToString & "?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2, "Household Name") = MsgBoxResult.Yes Then
       With Databases.Households

@@ -24,13 +24,13 @@ Public Class WindowVolunteering
         ' The Administration tab is never shown; AdminList gets no items here.
         Me.WinTabPages.TabPages.Remove(Me.AdminPage)
 
-        If Database_MANAGER.UserAccess(3) Then
+        If Database_MANAGER.UserAccess(UserAccessTypes.EDIT_MEMBERSHIP) Then
             With Me.AdminList.Items
             End With
         End If
         ' Without right 11 the Save button is hidden. CheckSave and DisplayItem read
         ' SaveButton.Visible as the "may edit" flag, so a read-only user is never asked to save.
-        If Database_MANAGER.UserAccess(11) Then
+        If Database_MANAGER.UserAccess(UserAccessTypes.EDIT_GROUPS_VOLUNTEERING) Then
             CanRestore = True
         Else
             Me.SaveButton.Visible = False
