@@ -10,13 +10,13 @@ Partial Public Class Reports
     Private Shared Function SummaryReport(ByVal RepType As ReportTypes, ByVal ActiveOnly As Boolean, ByVal NoZeroBal As Boolean,
                       ByVal TaxDedOnly As Boolean, ByVal PledgeOnly As Boolean, ByVal MembersOnly As Boolean,
                       ByVal SelectedFunds As Boolean, Optional ByVal NoAutoPay As Boolean = False, Optional ByVal MakeLabels As Boolean = False) As Boolean
-        Dim Col11 As Integer
+        Dim LastCol As Integer
         Dim KeepTaxInfo As Boolean = False
         'Column settings:
         ' 0 = T/TB/B/BI, 1 = Donor name, 2 = Fund name, 3 = Received amount, 4=unpaid amount, 5=Total, 6=Pledge flag ("P")
         Dim NonContribsOnly As Boolean
         Dim FundLabel As String
-        ' This must run before the Col11 selection, because FEES and FEESDUE are rewritten to
+        ' This must run before the LastCol selection, because FEES and FEESDUE are rewritten to
         ' CONTRIBS and PLEDGES. The rewritten type then decides the columns, the organization
         ' exclusion and the labels.
         Select Case RepType
@@ -32,17 +32,17 @@ Partial Public Class Reports
                 NonContribsOnly = False
                 FundLabel = "Pledge"
         End Select
-        ' Col11 is the last column index, and arrays declared with it hold Col11 + 1 entries.
+        ' LastCol is the last column index, and arrays declared with it hold LastCol + 1 entries.
         ' CONTRIBS keeps columns 0 to 3, ATTENDEE has no amount columns, and GIVING adds the
         ' pledge flag in column 6.
-        Col11 = 5
+        LastCol = 5
         Select Case RepType
             Case ReportTypes.CONTRIBS
-                Col11 = 3
+                LastCol = 3
             Case ReportTypes.GIVING
-                Col11 = 6
+                LastCol = 6
             Case ReportTypes.ATTENDEE
-                Col11 = 2
+                LastCol = 2
         End Select
         Select Case RepType
             ' For these reports a household is one donor. Its congregants' activity is tallied
@@ -74,7 +74,7 @@ Partial Public Class Reports
         Dim Rows As New ArrayList
         Dim I As Integer, Column As Integer
         ' Indexed by fund list position from 1; row 0 stays unused.
-        Dim GrandTotals(Transactions.Funds.Count, Col11) As Decimal
+        Dim GrandTotals(Transactions.Funds.Count, LastCol) As Decimal
         ReDim FundAppears(Transactions.Funds.Count)
         'Prevent donor duplicates (e.g., a family member may have done business both as part of the family and as
         'a separate individual, such as for holiday or other events):
@@ -91,7 +91,7 @@ Partial Public Class Reports
                     For Each Org As objOrganization In Organizations.Records
                         With Org
                             Donors.Add("", .DonorID)
-                            SummaryByDonor(Rows, Col11, GrandTotals, Org, RepType, ActiveOnly, NoZeroBal, NoAutoPay, TaxDedOnly, NonContribsOnly, PledgeOnly, MembersOnly, SelectedFunds, MakeLabels)
+                            SummaryByDonor(Rows, LastCol, GrandTotals, Org, RepType, ActiveOnly, NoZeroBal, NoAutoPay, TaxDedOnly, NonContribsOnly, PledgeOnly, MembersOnly, SelectedFunds, MakeLabels)
                         End With
                         StatusBarManager.Advance()
                     Next
@@ -115,7 +115,7 @@ Partial Public Class Reports
                     ' Collection.Add raises an error on a repeated key, so each DonorID must be
                     ' unique across organizations, households and congregants.
                     Donors.Add("", .DonorID)
-                    SummaryByDonor(Rows, Col11, GrandTotals, Hhld, RepType, ActiveOnly, NoZeroBal, NoAutoPay, TaxDedOnly, NonContribsOnly, PledgeOnly, MembersOnly, SelectedFunds,
+                    SummaryByDonor(Rows, LastCol, GrandTotals, Hhld, RepType, ActiveOnly, NoZeroBal, NoAutoPay, TaxDedOnly, NonContribsOnly, PledgeOnly, MembersOnly, SelectedFunds,
                                    MakeLabels, IIf(KeepTaxInfo, .Congregants, Nothing), PledgeTotal)
                     For Each person As objIndividual In .Congregants
                         With person
@@ -126,7 +126,7 @@ Partial Public Class Reports
                                 Donors.Add("", .DonorID)
                                 If Not KeepTaxInfo Then
                                     'For these reports, we handle dependents or additional congregants as individuals
-                                    SummaryByDonor(Rows, Col11, GrandTotals, person, RepType, ActiveOnly, NoZeroBal, NoAutoPay, TaxDedOnly, NonContribsOnly, PledgeOnly, MembersOnly, SelectedFunds, MakeLabels)
+                                    SummaryByDonor(Rows, LastCol, GrandTotals, person, RepType, ActiveOnly, NoZeroBal, NoAutoPay, TaxDedOnly, NonContribsOnly, PledgeOnly, MembersOnly, SelectedFunds, MakeLabels)
                                 End If
                             End If
                         End With
@@ -162,7 +162,7 @@ Partial Public Class Reports
                     End With
                 Next
                 TalliedFunds = 0
-                ReDim Totals0(Col11)
+                ReDim Totals0(LastCol)
                 For I = 1 To Transactions.Funds.Count
                     SelectedFund = Transactions.Funds(I)
                     Column = SelectedFund.Code
@@ -183,7 +183,7 @@ Partial Public Class Reports
                     If FundTotals(Column, 2) <> 0 Then
                         FundAppears(I) = True
                         TalliedFunds += 1
-                        ReDim Row(Col11)
+                        ReDim Row(LastCol)
                         ' Only the first unattributed row carries the "T" marker and the heading,
                         ' so the group starts with one bordered row.
                         If Not FirstTally Then
@@ -203,7 +203,7 @@ Partial Public Class Reports
                                 ' FundAppears. So "Totals by Fund" includes them, and a fund can
                                 ' appear there with no donor row.
                                 GrandTotals(I, 3) = GrandTotals(I, 3) + Subtot
-                                If Col11 >= 5 Then
+                                If LastCol >= 5 Then
                                     Row(5) = AsCurrencyBz(Subtot)
                                     Totals0(5) = Totals0(5) + Subtot
                                     GrandTotals(I, 5) = GrandTotals(I, 5) + Subtot
@@ -215,7 +215,7 @@ Partial Public Class Reports
                 ' The subtotal row is added only when more than one fund was tallied.
                 If TalliedFunds > 1 Then
                     'Other monies that are no longer tracked (funds no longer in use):
-                    Dim Row0(Col11) As String
+                    Dim Row0(LastCol) As String
                     Row0(0) = "BI"
                     Row0(3) = AsCurrencyBz(Totals0(3))   'Received total
                     If RepType <> ReportTypes.CONTRIBS Then
@@ -229,7 +229,7 @@ Partial Public Class Reports
                 ' The noncontributor report gets no totals section.
                 If RepType <> ReportTypes.NONCONTRIB Then
                     'With more than one fund in use, add totals by fund:
-                    Dim Totals0(Col11) As Decimal, Row0(Col11) As String
+                    Dim Totals0(LastCol) As Decimal, Row0(LastCol) As String
                     ' The fund-totals report drops every donor row and keeps only the per-fund
                     ' rows and the grand total. Those rows carry no marker, so they print in the
                     ' plain style.
@@ -242,12 +242,12 @@ Partial Public Class Reports
                     End If
                     For Column = 1 To Transactions.Funds.Count
                         If FundAppears(Column) Then
-                            ReDim Row0(Col11)
+                            ReDim Row0(LastCol)
                             If RepType <> ReportTypes.FUNDSTOTALS Then
                                 Row0(0) = "B"
                             End If
                             Row0(2) = Transactions.Funds(Column).Name
-                            If Col11 >= 3 Then
+                            If LastCol >= 3 Then
                                 Row0(3) = AsCurrencyBz(GrandTotals(Column, 3)) 'Received total
                                 Totals0(3) = Totals0(3) + GrandTotals(Column, 3)
                                 If RepType <> ReportTypes.CONTRIBS Then
@@ -260,14 +260,14 @@ Partial Public Class Reports
                             Rows.Add(Row0)
                         End If
                     Next
-                    ReDim Row0(Col11)
+                    ReDim Row0(LastCol)
                     Row0(0) = "TB"
                     If RepType = ReportTypes.FUNDSTOTALS Then
                         Row0(2) = "Grand Total"
                     Else
                         Row0(1) = "Grand Total"
                     End If
-                    If Col11 >= 3 Then Row0(3) = AsCurrencyBz(Totals0(3))   'Received total
+                    If LastCol >= 3 Then Row0(3) = AsCurrencyBz(Totals0(3))   'Received total
                     Select Case RepType
                         Case ReportTypes.PLEDGES, ReportTypes.GIVING, ReportTypes.FUNDSTOTALS, ReportTypes.BELOWMIN, ReportTypes.PLEDGEEXEMPT, ReportTypes.DIDNOTRENEW, ReportTypes.OVERPAIDPLEDGES, ReportTypes.UNACKPLEDGES, ReportTypes.UNPAIDPLEDGES
                             'All fields populated
@@ -278,7 +278,7 @@ Partial Public Class Reports
                     End Select
                     Rows.Add(Row0)  'Totals row
                 End If
-                Dim labels(Col11) As String, widths(Col11) As Single
+                Dim labels(LastCol) As String, widths(LastCol) As Single
                 Select Case RepType
                     Case ReportTypes.PLEDGES, ReportTypes.BELOWMIN, ReportTypes.PLEDGEEXEMPT, ReportTypes.DIDNOTRENEW, ReportTypes.UNACKPLEDGES, ReportTypes.UNPAIDPLEDGES, ReportTypes.PAYMENTS, ReportTypes.NONCONTRIB
                         labels = {"", "Donor", "Fund", "Received", "Unpaid", "TOTAL"}
@@ -323,16 +323,16 @@ Partial Public Class Reports
                         ' True below.
                         If Pdf IsNot Nothing Then
                             With Pdf
-                                Table = New objPDFtable(Col11)
+                                Table = New objPDFtable(LastCol)
                                 With Table
                                     .SetAbsoluteColumnWidthsInInches(widths)
-                                    Cells = .FormatCells(Col11, 1, 6, CellBorder.BOTTOM)
+                                    Cells = .FormatCells(LastCol, 1, 6, CellBorder.BOTTOM)
                                     .AddRow(labels, FontSize10.BOLD, Cells)
                                     .HeaderRows = 1
-                                    boldCells = .FormatCells(Col11, 2, 4, CellBorder.TOP)
+                                    boldCells = .FormatCells(LastCol, 2, 4, CellBorder.TOP)
                                     boldCells(1).HorizontalAlignment = Element.ALIGN_LEFT
                                     boldCells(2).HorizontalAlignment = Element.ALIGN_LEFT
-                                    norborderCells = .FormatCells(Col11, 2, 5, CellBorder.NONE)
+                                    norborderCells = .FormatCells(LastCol, 2, 5, CellBorder.NONE)
                                     norborderCells(1).HorizontalAlignment = Element.ALIGN_LEFT
                                     norborderCells(2).HorizontalAlignment = Element.ALIGN_LEFT
                                     For Each Row0 As String() In Rows
