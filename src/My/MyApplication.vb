@@ -111,7 +111,6 @@ Namespace My
                     If OpenForms.Count >= CountBefore Then FormIndex += 1
                 End While
             Catch ex As Exception
-                '29121 Fix isn't handling specific errors at initialization time 18.2
                 ExceptionHandling.Log(ex, "MyApplication_CleanUp:Application.OpenForms")
             End Try
 

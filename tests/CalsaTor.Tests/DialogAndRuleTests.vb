@@ -1,9 +1,9 @@
 Imports System.IO
 Imports System.Drawing
 
-' D2/D4 amount checks and the transaction type names, C10 a child's RE years, C9 moving a congregant, C15 restoring
-' an archived household, C16 a checklist assignment, a leader's tick on its own row and the volunteering checklist's
-' title, and I2 a password change: each through the window that opens it, the Records window as WindowMain creates it.
+' Amount checks and the transaction type names, a child's RE years, moving a congregant, restoring an archived
+' household, a checklist assignment, a leader's tick on its own row and the volunteering checklist's title, and a
+' password change: each through the window that opens it, the Records window as WindowMain creates it.
 Public Class DialogAndRuleTests
 
     ''' <summary>The Smiths (Ann primary, Bob), the archived Jones household (Carl) and three groups.</summary>

@@ -1,7 +1,7 @@
 Imports System.IO
 
-' F2/F4/F6/F7/D9: the documents, each through the program's own entry point below its dialogs, read back from the
-' PDF the viewer shows; A4: the user guide.
+' The documents, each through the program's own entry point below its dialogs, read back from the PDF the viewer
+' shows; the user guide.
 Public Class DocumentTests
 
     Private Shared ReadOnly Today As String = Format(Now, "M/d/yyyy")
@@ -123,7 +123,7 @@ Public Class DocumentTests
         End Using
     End Sub
 
-    ' F5: sorted by the date joined, in date order.
+    ' Members history: sorted by the date joined, in date order.
     <Fact>
     Public Sub MembersHistoryInOrderJoined()
         TestDatabase.Reset()

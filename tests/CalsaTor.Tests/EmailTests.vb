@@ -4,8 +4,8 @@ Imports System.Net.Sockets
 Imports ConstantContactBO
 Imports ConstantContactUtility
 
-' I8, I10, K2, C16: Constant Contact through the stand-in account file (stubs/ConstantContact).
-' I4, I5, D9, F11: e-mail sent for real to a local SMTP server (Debian's python3-aiosmtpd).
+' Constant Contact through the stand-in account file (stubs/ConstantContact).
+' E-mail sent for real to a local SMTP server (Debian's python3-aiosmtpd).
 Public Class EmailTests
 
     <Fact>

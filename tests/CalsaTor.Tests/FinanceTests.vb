@@ -1,7 +1,7 @@
 Imports System.IO
 
-' F1/G1: the directories (Directories.Create, as the Membership and Education windows call it). J1, J3, J4, J6, J7: the
-' Finance window's own entries. Documents are read back from the PDF the viewer shows.
+' The directories (Directories.Create, as the Membership and Education windows call it) and the Finance window's own
+' entries. Documents are read back from the PDF the viewer shows.
 Public Class FinanceTests
 
     Private Shared ReadOnly Today As String = Format(Now, "M/d/yyyy")
@@ -181,7 +181,7 @@ Public Class FinanceTests
         End Using
     End Sub
 
-    ' J1: a household that gave is no non-contributor, nor are its members; one that gave nothing is listed once.
+    ' A household that gave is no non-contributor, nor are its members; one that gave nothing is listed once.
     <Fact>
     Public Sub NonContributorsAreListedOnceAndOnlyThoseWhoGaveNothing()
         Seed()
@@ -201,7 +201,7 @@ Public Class FinanceTests
         End Using
     End Sub
 
-    ' J3: statements on paper for members, with labels: a label for each statement written, and only for those.
+    ' Statements on paper for members, with labels: a label for each statement written, and only for those.
     <Fact>
     Public Sub StatementLabelsOnlyForStatementsWritten()
         Seed()

@@ -1,9 +1,9 @@
 Imports System.IO
 Imports System.Reflection
 
-' A5 main window and menu, A7 exit, A9 due automatic payments; C1-C18 households, D1-D8 contributions and E1-E5
-' organizations: each job through the Records window as WindowMain opens it, its buttons pressed and its dialogs
-' answered by the DialogDriver, then read back from the stand-in server; then the rules those jobs rest on.
+' The main window and menu, exit, due automatic payments, households, contributions and organizations: each job
+' through the Records window as WindowMain opens it, its buttons pressed and its dialogs answered by the
+' DialogDriver, then read back from the stand-in server; then the rules those jobs rest on.
 Public Class HouseholdTests
 
     Private Shared ReadOnly Today As String = Format(Now, "M/d/yyyy")
@@ -112,7 +112,7 @@ Public Class HouseholdTests
                                      End Sub)
     End Sub
 
-    ' A5, A7, C18: on the empty database the Records window opens on a new record; the menu leaves and comes back
+    ' On the empty database the Records window opens on a new record; the menu leaves and comes back
     ' to it, and Exit asks about an unsaved change.
     <Fact>
     Public Sub MenuOnEmptyDatabaseAndExitAskingToSave()
@@ -142,7 +142,7 @@ Public Class HouseholdTests
         Assert.Empty(Rows("RECORDS", "Individuals"))
     End Sub
 
-    ' A9: at start the payments due since the last check are posted, each on its own date, and the schedule moves on.
+    ' At start the payments due since the last check are posted, each on its own date, and the schedule moves on.
     <Fact>
     Public Sub DueAutomaticPaymentsArePostedAtStart()
         SeedHouseholds()
@@ -171,7 +171,7 @@ Public Class HouseholdTests
         Assert.NotEqual("", TestDatabase.Sheet("SETTINGS", "Settings")(3)(2))
     End Sub
 
-    ' C3, C6, C10: a household added from the empty database with its first member, a second member and a child.
+    ' A household added from the empty database with its first member, a second member and a child.
     <Fact>
     Public Sub NewHouseholdWithMembersAndChild()
         TestDatabase.Reset()
@@ -217,7 +217,7 @@ Public Class HouseholdTests
         Assert.Equal("3", TestDatabase.Sheet("SETTINGS", "Settings")(4)(2))
     End Sub
 
-    ' C1, C4, C5, C18: browsing with an unsaved change, the household's details, a member's details saved on leaving
+    ' Browsing with an unsaved change, the household's details, a member's details saved on leaving
     ' them, and renaming the household after its other primary member.
     <Fact>
     Public Sub HouseholdDetailsRenameAndUnsavedChanges()
@@ -258,7 +258,7 @@ Public Class HouseholdTests
         Assert.Equal("555-0101", Person("John")("phone"))
     End Sub
 
-    ' C7, C8, C11: a member's affiliation changed with the reason asked, a member removed, a child removed.
+    ' A member's affiliation changed with the reason asked, a member removed, a child removed.
     <Fact>
     Public Sub MemberAffiliationChangeAndRemovals()
         SeedHouseholds()
@@ -297,7 +297,7 @@ Public Class HouseholdTests
         Assert.Equal("SMITH, John", Rows("RECORDS", "Households").Single(Function(h) h("recordid") = "Smith-J")("lookupname"))
     End Sub
 
-    ' C2, C14: looking a household up (a search with no match first), then archiving the first household.
+    ' Looking a household up (a search with no match first), then archiving the first household.
     <Fact>
     Public Sub LookupThenArchiveFirstHousehold()
         SeedHouseholds()
@@ -326,7 +326,7 @@ Public Class HouseholdTests
         Assert.Equal({"I", "Other"}, {Person("Ann")("status"), Person("Ann")("endedmembershipreason")})
     End Sub
 
-    ' D1, D2, D3: a contribution split between two funds (the split first not adding up), a pledge and a minimum
+    ' A contribution split between two funds (the split first not adding up), a pledge and a minimum
     ' pledge exemption; the fund summary shows pledged, paid and unpaid.
     <Fact>
     Public Sub ContributionPledgeAndExemption()
@@ -372,7 +372,7 @@ Public Class HouseholdTests
         Assert.Equal("3", TestDatabase.Sheet("SETTINGS", "Settings")(6)(2))
     End Sub
 
-    ' D4: a donor's new automatic payment, after one was removed (ids 1 and 3 left); the due ones are posted when
+    ' A donor's new automatic payment, after one was removed (ids 1 and 3 left); the due ones are posted when
     ' the form closes.
     <Fact>
     Public Sub AutomaticPaymentAddedAndPosted()
@@ -415,7 +415,7 @@ Public Class HouseholdTests
         Assert.All(posted, Sub(t) Assert.Equal({"Jones-A", "AutoPay", Today}, {t("recordid"), t("reference"), t("date")}))
     End Sub
 
-    ' D5, D6, D7, D8: a gift edited, an undeposited gift voided, a deposited one reversed out, and the household's
+    ' A gift edited, an undeposited gift voided, a deposited one reversed out, and the household's
     ' gifts reassigned to a member.
     <Fact>
     Public Sub TransactionsEditedVoidedReversedAndReassigned()
@@ -464,7 +464,7 @@ Public Class HouseholdTests
         Assert.Equal("0", Rows("RECORDS", "Households").Single(Function(h) h("recordid") = "Jones-A")("contribslink"))
     End Sub
 
-    ' D4: the donor's saved automatic payment shows when the form opens; Save changes it and Remove removes it.
+    ' The donor's saved automatic payment shows when the form opens; Save changes it and Remove removes it.
     <Fact>
     Public Sub SavedAutomaticPaymentIsShownChangedAndRemoved()
         SeedHouseholds()
@@ -499,7 +499,7 @@ Public Class HouseholdTests
         Assert.Empty(Rows("FINANCE", "AutoPay"))
     End Sub
 
-    ' D8: a household's only gift reassigned to a member who has gifts of her own hangs after her oldest one.
+    ' A household's only gift reassigned to a member who has gifts of her own hangs after her oldest one.
     <Fact>
     Public Sub ReassignedGiftJoinsTheEndOfTheMembersChain()
         SeedHouseholds()
@@ -527,7 +527,7 @@ Public Class HouseholdTests
         Assert.Equal("2", Person("Ann")("contribslink"))
     End Sub
 
-    ' E1-E5: an organization added (a blank name refused first), a second one, browsing, an edit, archiving the first
+    ' An organization added (a blank name refused first), a second one, browsing, an edit, archiving the first
     ' and restoring it.
     <Fact>
     Public Sub OrganizationAddedEditedArchivedAndRestored()

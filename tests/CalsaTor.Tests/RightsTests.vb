@@ -1,4 +1,4 @@
-' A2: the rights a user has after sign-in (Database_MANAGER.UserAccess, tested by number in the windows) from the rights
+' The rights a user has after sign-in (Database_MANAGER.UserAccess, as the windows test them) from the rights
 ' stored for the user (access, hex bits in UserAccessTypes order, as FormDatabaseUsers saves them).
 Public Class RightsTests
 

@@ -1,4 +1,4 @@
-' A1-A3: start against the stand-in server, sign in, forced password change.
+' Start against the stand-in server, sign in, forced password change.
 Public Class SignInTests
 
     <Fact>

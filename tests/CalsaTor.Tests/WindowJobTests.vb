@@ -1,8 +1,7 @@
 Imports System.Reflection
 
-' F8-F11 groups and the Membership edit lists, G4 the attendance summary, G6-G10 classes, H2-H4 volunteering, I1, I3,
-' I6, I7, I11 settings: each job through its window's own handlers, the window created as WindowMain creates it, its
-' dialogs answered by the DialogDriver.
+' Groups and the Membership edit lists, the attendance summary, classes, volunteering and settings: each job through
+' its window's own handlers, the window created as WindowMain creates it, its dialogs answered by the DialogDriver.
 Public Class WindowJobTests
 
     ''' <summary>Signs in on a fresh copy of the empty database, after the seed rows were added.</summary>
@@ -80,7 +79,6 @@ Public Class WindowJobTests
                                                   End Sub))
     End Sub
 
-    ' F8
     <Fact>
     Public Sub GroupsAreAddedReorderedFilteredRemovedAndRestored()
         Using driver As New DialogDriver
@@ -131,7 +129,6 @@ Public Class WindowJobTests
         End Using
     End Sub
 
-    ' F9
     <Fact>
     Public Sub GroupMembersAndLeadersAreRemovedWithOrWithoutHistory()
         Using driver As New DialogDriver
@@ -161,7 +158,6 @@ Public Class WindowJobTests
         End Using
     End Sub
 
-    ' F10
     <Fact>
     Public Sub GroupCategoriesAreEditedAndARemovedOneLeavesItsGroups()
         Using driver As New DialogDriver
@@ -186,7 +182,6 @@ Public Class WindowJobTests
         End Using
     End Sub
 
-    ' F11
     <Fact>
     Public Sub MembershipListsAreEditedFromTheAdministrationPage()
         Using driver As New DialogDriver
@@ -254,7 +249,6 @@ Public Class WindowJobTests
         Seed("RECORDS", "Assignments", "personid=1", "activityid=1", "type=12", "startdate=1/1/2025")
     End Sub
 
-    ' G6
     <Fact>
     Public Sub ClassesAndClassCategoriesAreManaged()
         Using driver As New DialogDriver
@@ -296,7 +290,6 @@ Public Class WindowJobTests
         End Using
     End Sub
 
-    ' G7
     <Fact>
     Public Sub AClassScheduleIsSavedWithItsFirstDateAndAtMost52Dates()
         Using driver As New DialogDriver
@@ -323,7 +316,7 @@ Public Class WindowJobTests
         End Using
     End Sub
 
-    ' G7 as Mono runs it: its picker raises no CloseUp, and its closing calendar hands the focus back.
+    ' A class schedule as Mono runs it: its picker raises no CloseUp, and its closing calendar hands the focus back.
     <Fact>
     Public Sub ADatePickedInTheCalendarIsKeptAndAnEarlierLastDateRefused()
         Using driver As New DialogDriver
@@ -351,7 +344,6 @@ Public Class WindowJobTests
         End Using
     End Sub
 
-    ' G8
     <Fact>
     Public Sub AttendanceIsTakenForTheSelectedDate()
         Using driver As New DialogDriver
@@ -372,7 +364,7 @@ Public Class WindowJobTests
         End Using
     End Sub
 
-    ' G4: the summary by class counts each date's attendance under that date, after an excluded date too.
+    ' The attendance summary by class counts each date's attendance under that date, after an excluded date too.
     <Fact>
     Public Sub AttendanceSummaryCountsUnderTheirDates()
         Using driver As New DialogDriver
@@ -396,7 +388,6 @@ Public Class WindowJobTests
         End Using
     End Sub
 
-    ' G9
     <Fact>
     Public Sub StudentsAndTeachersAreRemovedAtTheClassEnd()
         Using driver As New DialogDriver
@@ -420,7 +411,6 @@ Public Class WindowJobTests
         End Using
     End Sub
 
-    ' G10
     <Fact>
     Public Sub GradesAdvanceAndClassEnrollmentsReset()
         Using driver As New DialogDriver
@@ -445,7 +435,6 @@ Public Class WindowJobTests
         End Using
     End Sub
 
-    ' H2-H4
     <Fact>
     Public Sub VolunteeringActivitiesVolunteersAndCategoriesAreEdited()
         Using driver As New DialogDriver
@@ -455,13 +444,13 @@ Public Class WindowJobTests
             Seed("RECORDS", "Assignments", "personid=1", "activityid=1", "type=21", "startdate=1/1/2025")
             SignIn(driver)
             Dim w = Open(Of WindowVolunteering)("ItemsPage")
-            ' H3: John stops greeting, history kept.
+            ' John stops greeting, history kept.
             Assert.Equal({"John Smith"}, w.Names1List.Items.Cast(Of Object).Select(Function(i) i.ToString()))
             Click(w.EditNames1)
             w.Names1List.SelectedIndex = 0
             Click(w.RemoveName1Button)
             Assert.Equal({"I"}, Column("RECORDS", "Assignments", "status"))
-            ' H4: a category added, then H2: an activity added in it.
+            ' A category added, then an activity added in it.
             AnswerInputs(driver, "Sunday")
             OnDialog(Of FormEditNames)(driver, Sub(f)
                                                     Click(f.AddButton)
@@ -476,7 +465,6 @@ Public Class WindowJobTests
         End Using
     End Sub
 
-    ' I1, I3
     <Fact>
     Public Sub MyAccountShowsRightsLocksAndTheDocumentsFolder()
         Using driver As New DialogDriver
@@ -491,7 +479,7 @@ Public Class WindowJobTests
             w = Open(Of WindowSettings)("AccountPage")
             Assert.False(w.ChangePasswordButton.Enabled)
             Databases.Settings.DataUnlock(DataElements.Users)
-            ' I3: the proposed folder accepted (answered Yes) is kept for the next start.
+            ' The proposed folder accepted (answered Yes) is kept for the next start.
             Dim folderField = GetType(FileSystemInterface).GetField("pDatabaseFolder", BindingFlags.NonPublic Or BindingFlags.Static)
             Try
                 Click(w.ChangeDocumentsFolderButton)
@@ -507,7 +495,6 @@ Public Class WindowJobTests
         End Using
     End Sub
 
-    ' I6, I7
     <Fact>
     Public Sub CongregationFinanceAndBackupSettingsAreSaved()
         Using driver As New DialogDriver
@@ -546,7 +533,6 @@ Public Class WindowJobTests
         End Using
     End Sub
 
-    ' I11
     <Fact>
     Public Sub DatabaseUsersAreAddedCheckedResetAndRemoved()
         Using driver As New DialogDriver
