@@ -206,7 +206,6 @@ Public Class WindowSettings
         CCPassword.Text = ConstantContactCredentials.Password
         CCAPIKey.Text = ConstantContactCredentials.APIKey
         CCLastSync.Text = Formatted.AsDateTime(Databases.Settings.LastTimeConstantContactSyncCompleted)
-        CCDefaultList.Enabled = ConstantContactInterface.Available
         CCResync.Visible = Enabled AndAlso ConstantContactInterface.Available
         CCUsername.Enabled = Enabled
         CCPassword.Enabled = Enabled
