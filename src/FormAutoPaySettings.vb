@@ -157,9 +157,11 @@ Public Class FormAutoPaySettings
 
                             ' determine number of scheduled payments to show as pledges
                             Dim CurrentPledgeAmount As Decimal = 0
-                            ' Sums every existing pledge on the new fund for this donor, with no
-                            ' date filter.
-                            For Each T In Databases.Transactions(ThisDonor, Nothing, False)
+                            ' Sums the donor's existing pledges on the new fund from the first day of the
+                            ' fiscal year holding the effective date; earlier years' pledges do not count.
+                            Dim FiscalYearStart As Date = DateSerial(Year(NewEffectiveDate), Databases.Settings.Financial.FirstMonthOfFiscalYear, 1)
+                            If FiscalYearStart > NewEffectiveDate Then FiscalYearStart = FiscalYearStart.AddYears(-1)
+                            For Each T In Databases.Transactions(ThisDonor, FiscalYearStart, False)
                                 If T.TransType = TransTypes.Pledge Then
                                     For Each PledgeSE In T.SplitEntries
                                         If PledgeSE.Fund = NewFund Then
