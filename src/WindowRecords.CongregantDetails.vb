@@ -601,6 +601,7 @@ Partial Public Class WindowRecords
             If .IsStaff Then
                 Staff.Checked = True
             Else
+                Staff.Checked = False
                 Term.Text = .Term
             End If
 

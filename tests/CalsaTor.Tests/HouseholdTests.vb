@@ -24,21 +24,23 @@ Public Class HouseholdTests
     End Sub
 
     ''' <summary>
-    ''' The Smiths (Smith-J): John (member, primary, id 1), Mary Brown (member, primary, id 2) and their child Tim
-    ''' (id 3); the Joneses (Jones-A): Ann (member, id 4); the funds General (pledge) and Building.
+    ''' The Smiths (Smith-J): John (member, primary, staff Minister, id 1), Mary Brown (member, primary, id 2) and their
+    ''' child Tim (id 3); the Joneses (Jones-A): Ann (member, id 4); the funds General (pledge) and Building.
     ''' </summary>
     Private Sub SeedHouseholds()
         TestDatabase.Reset()
         Seed("RECORDS", "Households", "status=A", "recordid=Smith-J", "lookupname=SMITH, John & BROWN, Mary", "contribslink=0")
         Seed("RECORDS", "Households", "status=A", "recordid=Jones-A", "lookupname=JONES, Ann", "contribslink=0")
         Seed("RECORDS", "Individuals", "status=A", "recordid=Smith-J", "id=1", "firstname=John", "lastname=Smith", "gender=M",
-             "affiliationtype=M", "affiliationyear=2020", "primary=Y", "reprimarycontact=Y", "startedmembershipdate=1/5/2020")
+             "affiliationtype=M", "affiliationyear=2020", "primary=Y", "reprimarycontact=Y", "startedmembershipdate=1/5/2020",
+             "position=Minister", "term=staff")
         Seed("RECORDS", "Individuals", "status=A", "recordid=Smith-J", "id=2", "firstname=Mary", "lastname=Brown", "gender=F",
              "affiliationtype=M", "affiliationyear=2020", "primary=Y", "startedmembershipdate=1/5/2020")
         Seed("RECORDS", "Individuals", "status=A", "recordid=Smith-J", "id=3", "firstname=Tim", "lastname=Smith", "gender=M",
              "affiliationtype=C", "birthdate=5/5/2015")
         Seed("RECORDS", "Individuals", "status=A", "recordid=Jones-A", "id=4", "firstname=Ann", "lastname=Jones", "gender=F",
              "affiliationtype=M", "affiliationyear=2021", "primary=Y", "startedmembershipdate=1/5/2021")
+        TestDatabase.AddRows("RECORDS", "Lists", "Minister")
         Seed("FINANCE", "Funds", "status=A", "id=1", "name=General", "order=1", "pledge=Y", "taxded=Y")
         Seed("FINANCE", "Funds", "status=A", "id=2", "name=Building", "order=2", "taxded=Y")
         SetSetting(5, 3, "4")
@@ -597,10 +599,12 @@ Public Class HouseholdTests
                 AnswerReason(driver, 0)
                 w.DeleteCongregantButton.PerformClick()
                 Assert.Equal("JONES, Bob", w.Text)
-                ' A household with two primary members takes no third.
+                ' A household with two primary members takes no third; the new one is not staff like John shown before.
                 w.NextRecordButton.PerformClick()
+                Assert.True(w.Staff.Checked)
                 w.AddCongregantButton.PerformClick()
                 Assert.False(w.Primary.Checked)
+                Assert.False(w.Staff.Checked)
                 w.Primary.Checked = True
                 Assert.False(w.Primary.Checked)
             End Using
