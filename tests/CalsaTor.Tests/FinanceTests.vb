@@ -256,11 +256,12 @@ Public Class FinanceTests
     Public Sub AutomaticPaymentsMovedToAnotherFundWithPledges()
         Seed()
         Dim effective = DateSerial(Year(Now) + 1, 1, 1)
+        Dim effectiveText = Format(effective, "M/d/yyyy")
         TestDatabase.AddRows("FINANCE", "AutoPay", Row("FINANCE", "AutoPay", "id=1", "recordid=Smith-F1", "type=3", "fund1=1",
-            "amount1=10", "startdate=" & Format(effective, "M/d/yyyy"), "nextdate=" & Format(effective, "M/d/yyyy")))
+            "amount1=10", "startdate=" & effectiveText, "nextdate=" & effectiveText))
         TestDatabase.AddRows("TRANSACTIONS1", "Sheet 1",
             Row("TRANSACTIONS1", "Sheet 1", "id=4", "recordid=Smith-F1", "type=7", "fund1=2", "amount1=500", "date=" & Format(effective.AddYears(-1), "M/d/yyyy")),
-            Row("TRANSACTIONS1", "Sheet 1", "id=5", "recordid=Smith-F1", "type=7", "fund1=2", "amount1=20", "date=" & Format(effective, "M/d/yyyy")))
+            Row("TRANSACTIONS1", "Sheet 1", "id=5", "recordid=Smith-F1", "type=7", "fund1=2", "amount1=20", "date=" & effectiveText))
         SetSetting(7, 3, "5")
         Using driver As New DialogDriver
             Assert.True(TestDatabase.SignIn(driver), String.Join(" | ", driver.Messages))
@@ -278,9 +279,9 @@ Public Class FinanceTests
         End Using
         Dim schedules = Rows("FINANCE", "AutoPay")
         Assert.Equal({"1", Format(effective.AddDays(-1), "M/d/yyyy"), ""}, {schedules(0)("fund1"), schedules(0)("enddate"), schedules(0)("nextdate")})
-        Assert.Equal({"2", "10", Format(effective, "M/d/yyyy")}, {schedules(1)("fund1"), CStr(Value.ToDecimal(schedules(1)("amount1"))), schedules(1)("startdate")})
+        Assert.Equal({"2", "10", effectiveText}, {schedules(1)("fund1"), CStr(Value.ToDecimal(schedules(1)("amount1"))), schedules(1)("startdate")})
         Dim pledge = Rows("TRANSACTIONS1", "Sheet 1").Last()
-        Assert.Equal({"Smith-F1", "7", "2", "100", Format(effective, "M/d/yyyy")},
+        Assert.Equal({"Smith-F1", "7", "2", "100", effectiveText},
                      {pledge("recordid"), pledge("type"), pledge("fund1"), CStr(Value.ToDecimal(pledge("amount1"))), pledge("date")})
     End Sub
 
